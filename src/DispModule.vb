@@ -49,8 +49,8 @@ Module DispModule
     v = dspM(1, 0) * x + dspM(1, 1) * y + dspM(1, 2) * z
   End Sub
 
-  ''' <summary>Screen point of a world point; clamped to +-1E6 px, as GDI+ overflows beyond.</summary>
-  Private Function dspScreen(ByVal x As Double, ByVal y As Double, ByVal z As Double) As PointF
+  ''' <summary>Screen point of a world point (xp + Scal*u, yp - Scal*v), clamped to +-1E6 px, as GDI+ overflows beyond.</summary>
+  Public Function ScreenPoint(ByVal x As Double, ByVal y As Double, ByVal z As Double) As PointF
     Dim u, v As Double
     dspView(x, y, z, u, v)
     Return New PointF(CSng(Math.Max(-1000000.0, Math.Min(1000000.0, xp + Scal * u))),
@@ -59,7 +59,7 @@ Module DispModule
 
   Private Sub dspSeg(ByVal pen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double,
                      ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double)
-    grp.DrawLine(pen, dspScreen(x1, y1, z1), dspScreen(x2, y2, z2))
+    grp.DrawLine(pen, ScreenPoint(x1, y1, z1), ScreenPoint(x2, y2, z2))
   End Sub
 
   ''' <summary>The 8 corners of the extent through the current rotation give the view range (empty: +-10).</summary>
@@ -115,7 +115,7 @@ Module DispModule
     Dim pts(n) As PointF
     For i As Integer = 0 To n
       Dim t As Double = i / n, a As Double = a0 + sweep * t
-      pts(i) = dspScreen(cx + r * Math.Cos(a), cy + r * Math.Sin(a), work(7) + (work(10) - work(7)) * t)
+      pts(i) = ScreenPoint(cx + r * Math.Cos(a), cy + r * Math.Sin(a), work(7) + (work(10) - work(7)) * t)
     Next
     grp.DrawLines(myPen, pts)
   End Sub
@@ -201,7 +201,7 @@ Module DispModule
     For k As Integer = 0 To 2
       Dim q(2) As Double
       q(k) = d
-      Dim e As PointF = dspScreen(q(0), q(1), q(2))
+      Dim e As PointF = ScreenPoint(q(0), q(1), q(2))
       If Math.Abs(e.X - xp) + Math.Abs(e.Y - yp) < 1 Then Continue For
       dspSeg(pen, 0, 0, 0, q(0), q(1), q(2))
       grp.DrawString(names(k), dspFont, brush, e)

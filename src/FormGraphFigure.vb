@@ -331,9 +331,9 @@ Public Class FormGraphFigure
             Dim xs As Integer = CInt(Pwidth / 2)
             Dim ys As Integer = CInt(Pheight / 2)
             Dim xScal As Double
-            xScal = (Pos2.X - Pos1.X) / Pwidth
+            xScal = Math.Abs(Pos2.X - Pos1.X) / Pwidth
             Dim yScal As Double
-            yScal = (Pos2.Y - Pos1.Y) / Pheight
+            yScal = Math.Abs(Pos2.Y - Pos1.Y) / Pheight
             Dim runai As Double
             ' The larger fraction decides the scale, so the whole dragged box stays visible.
             ' Example: a 300 x 200 px drag in a 953 x 719 box gives 0.315 and 0.278, so Scal grows
