@@ -9,6 +9,11 @@ Public Module TestUtil
   ''' (when given), else closed with Cancel. Returns "caption: message" of each window in the order they opened.
   ''' </summary>
   Public Function Dialogs(ByVal act As Action, ByVal ParamArray answers() As String) As List(Of String)
+    Return DialogsTyping(act, Nothing, answers)
+  End Function
+
+  ''' <summary>As Dialogs above; fill (when given) first gets each window, e.g. to type into its boxes.</summary>
+  Public Function DialogsTyping(ByVal act As Action, ByVal fill As Action(Of Form), ByVal ParamArray answers() As String) As List(Of String)
     Dim seen As New List(Of String)
     Dim handled As New List(Of Form)
     Dim timer As New Timer With {.Interval = 30}
@@ -24,6 +29,7 @@ Public Module TestUtil
           Dim fi = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
           seen.Add(f.Text & ": " & If(fi Is Nothing, "", CStr(fi.GetValue(f))))
           Dim answer = If(seen.Count <= answers.Length, answers(seen.Count - 1), Nothing)
+          If fill IsNot Nothing Then fill(f)
           Dim button = If(answer Is Nothing, Nothing, FindButton(f, answer))
           If button IsNot Nothing Then
             button.PerformClick()
