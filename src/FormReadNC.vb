@@ -183,8 +183,8 @@ Public Class FormReadNC
 
         Catch ex As Exception
 
-            Ssr.Close()
-            Ssw.Close()
+            Ssr?.Close()
+            Ssw?.Close()
             If English Then
                 MsgBox("NC data can't read." & vbCrLf & ex.Message)
             Else
@@ -269,6 +269,7 @@ Public Class FormReadNC
             If work Is Nothing Then Exit Do
 
             ncLen = Len(work)
+            If ncLen = 0 Then Continue Do
 
             i = 0
             Dim ms As Char = CStr(work.Substring(i, 1))
