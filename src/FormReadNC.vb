@@ -258,6 +258,7 @@ Public Class FormReadNC
         movf(3, hpp, Pmd)
         az = 0
         bz = 0
+        iofc = 0 : iofs = 0
         itype = 1
         ' The first element of the program starts at (0, 0).
         LL1.EP = New Pnt(0, 0)
