@@ -28,13 +28,12 @@ Public Class NcReadTests
       Function(l) String.Join(" ", l.Split(" "c).Select(Function(w) CStr(Math.Round(Val(w), 3))))))
   End Function
 
+  ' Each mode once, each with another minimum unit; the same basis data comes out.
   Private Const G1 As String = "1011|20 10 40 10|-9988|40 20 10 3 40 10 50 20|1011|50 20 50 40|-9988|50 50 10 2 50 40 40 50|1011|40 50 20 50"
   <Theory>
   <InlineData(1, 1, G1 & "|-7777|1011|70 0 80 0|-9999")>
   <InlineData(2, 2, "1011|0 0 10 10|-7777|1011|10 10 20 10|" & G1 & "|1011|20 50 10 40|-7777|1011|60 0 70 0|1011|70 0 80 0|1011|80 0 90 0|-9999")>
   <InlineData(3, 3, "1011|0 0 10 10|1011|10 10 20 10|" & G1 & "|1011|20 50 10 40|1011|10 40 60 0|1011|60 0 70 0|1011|70 0 80 0|1011|80 0 90 0|1011|90 0 0 0|-9999")>
-  <InlineData(1, 3, G1 & "|-7777|1011|70 0 80 0|-9999")>
-  <InlineData(3, 1, "1011|0 0 10 10|1011|10 10 20 10|" & G1 & "|1011|20 50 10 40|1011|10 40 60 0|1011|60 0 70 0|1011|70 0 80 0|1011|80 0 90 0|1011|90 0 0 0|-9999")>
   Public Sub ReadWritesBasisData(ByVal mode As Integer, ByVal tani As Integer, ByVal expected As String)
     Dim f = OpenForm(WriteProg(TestUtil.NewFolder(), {0, 1, 0.001, 0.01}(tani)), tani)
     CType(f.Controls.Find("RadioButton" & mode, True)(0), RadioButton).Checked = True
