@@ -724,7 +724,6 @@ Partial Public Class FormProfile
         anEnd = NCDat(ia2).Ano
 
         If anE > 0 Then
-            If anE <> anEnd Then
                 If i1 = 1 Or (i1 = 0 And anE = anE2) Then
                     ''G00連続
                     sw3.WriteLine("G" & Format(arcrilin.Hko, "00") & _
@@ -744,7 +743,6 @@ Partial Public Class FormProfile
                 Else
                     iE = iE + 1
                 End If
-            End If
         Else
             If iE < ia2 Then
                 If i1 = 1 Then
