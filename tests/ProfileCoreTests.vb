@@ -97,7 +97,7 @@ Public Class ProfileCoreTests
     Kan(1, 0, 3, 12, 1, 1, 55, 45)
   End Sub
 
-  'Esc on the progress window, pressed when it shows path 100, stops the search of 400 notches there.
+  'Esc on the progress window, pressed when it shows path 20, stops the search of 400 notches there.
   <Fact>
   Public Sub EscStopsTheSearch()
     Dim recs As New List(Of String)
@@ -109,7 +109,7 @@ Public Class ProfileCoreTests
     Dim t As New Timer With {.Interval = 1}
     AddHandler t.Tick, Sub()
                          For Each fm As Form In Application.OpenForms
-                           If TypeOf fm Is FormProcess AndAlso DirectCast(fm, FormProcess).ProgressBar1.Value >= 100 Then
+                           If TypeOf fm Is FormProcess AndAlso DirectCast(fm, FormProcess).ProgressBar1.Value >= 20 Then
                              fm.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fm, {New KeyEventArgs(Keys.Escape)})
                            End If
                          Next
@@ -127,7 +127,7 @@ Public Class ProfileCoreTests
       t.Stop()
     End Try
     Assert.True(FlagAbort)
-    Assert.InRange(KanNo, 99, 398)
+    Assert.InRange(KanNo, 19, 398)
     Assert.Equal(Enumerable.Range(1, KanNo), NCKan.Skip(1).Take(KanNo).Select(Function(e) e.Pass))
     Assert.EndsWith("-9999", IO.File.ReadAllText(OutFile).Trim())
     FlagAbort = False
