@@ -183,8 +183,8 @@ Public Class FormReadNC
 
         Catch ex As Exception
 
-            Ssr?.Close()
-            Ssw?.Close()
+            Ssr.Close()
+            Ssw.Close()
             If English Then
                 MsgBox("NC data can't read." & vbCrLf & ex.Message)
             Else

@@ -54,7 +54,6 @@ Public Class NcReadTests
     f.DirChkBox.Checked = False
     f.txtNCdata.Text = nc
     f.txtDir.Text = Curdr & "\none"
-    Ssr = Nothing : Ssw = Nothing 'first run: no stream opened yet
     Assert.Contains("ＮＣデータが読めません。", Dialogs(Sub() f.btnRead.PerformClick()).Single())
     f.Close()
   End Sub
