@@ -1,6 +1,6 @@
 Public Class FormMenu
    Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
-      Dim Frm As New FormSet
+      Dim Frm As New FormSetNC
       Frm.ShowDialog()
    End Sub
 
