@@ -160,7 +160,7 @@ Module NCModuleX
   '   x1 y1 x2 y2 z1 z2 g           g = 0 rapid (G00), 1 feed (G01)
   '   -9988                         arc (G02/G03; helical when z1 <> z2)
   '   cx cy r dir sx sy ex ey z1 z2 dir 2 = G02 (CW), 3 = G03 (CCW); equal start and end = full circle
-  '   -9999                         end (File30: the caller writes it; File20: none, the file ends at EOF)
+  '   -9999                         end (File30: the caller writes it; File40: ncplotC; File20: none, the file ends at EOF)
   ' The first 4 / 8 values are the basis-data record. Numbers are Format(v, "0.000"), one space between;
   ' readers split on spaces and take CDbl. Nothing is written for G92 blocks, moves under 0.01 (lines only)
   ' or blocks without motion. No -7777 is written; a reader skips one if it meets it.
@@ -170,47 +170,156 @@ Module NCModuleX
   ''' Returns 1 on error (missing file, bad word, arc not buildable or not in G17), else 0.
   ''' </summary>
   Public Function ncplotX(ByVal ch As Integer, ByVal tanni As Double, ByVal nf As String) As Integer
+    Return PlotFile(Ssw, ch, tanni, nf)
+  End Function
+
+  ''' <summary>
+  ''' Writes the moves of the NC file open in Ssr to Ssw (File20: the caller writes 1010 and the colour before).
+  ''' Returns 1 on error, and then closes Ssr and Ssw.
+  ''' </summary>
+  Public Function ncplotY(ByVal zz As Double) As Integer
+    Try
+      NcReset()
+      If NcWalk(Ssr, zz, Function(a) PlotRec(Ssw, a)) = 0 Then Return 0
+    Catch ex As Exception
+    End Try
+    Ssr.Close()
+    Ssw.Close()
+    Return 1
+  End Function
+
+  ''' <summary>Writes the moves of NC file path to Curdr\File40 (1010, 0, records, -9999) for FormGraphProAra. Returns 1 on error.</summary>
+  Public Function ncplotC(ByVal path As String) As Integer
+    Dim sw As System.IO.StreamWriter = Nothing
+    Try
+      sw = New System.IO.StreamWriter(Curdr & "\File40")
+      ncplotC = PlotFile(sw, 0, 1, path)
+      sw.WriteLine("-9999")
+    Catch ex As Exception
+      ncplotC = 1
+    Finally
+      If sw IsNot Nothing Then sw.Close()
+    End Try
+  End Function
+
+  'One NC file as a plot block (1010, ch, records) to w
+  Private Function PlotFile(ByVal w As System.IO.TextWriter, ByVal ch As Integer, ByVal scale As Double, ByVal nf As String) As Integer
     Dim sr As System.IO.StreamReader = Nothing
-    Dim work As String, a As Arc, w(8) As Double
     Try
       sr = New System.IO.StreamReader(nf)
       NcReset()
-      Ssw.WriteLine("1010")
-      Ssw.WriteLine(ch)
-      Do
-        work = sr.ReadLine()
-        If work Is Nothing Then Exit Do
-        If work = "" OrElse InStr("%(O", work.Substring(0, 1)) > 0 Then Continue Do
-        If Tka62(tanni, work) = 1 Then Return 1
-        If igx(8) = 2 Or igx(8) = 30 Or igx(8) = 99 Then Exit Do
-        If igx(17) = 0 Then Continue Do
-        If igx(5) = 92 Then
-          movf(3, out, Pmd)
-          Continue Do
-        End If
-        If igx(1) < 2 Then
-          If Math.Abs(Pmd(1) - out(1)) < 0.01 And Math.Abs(Pmd(2) - out(2)) < 0.01 _
-            And Math.Abs(Pmd(3) - out(3)) < 0.01 Then Continue Do
-          Ssw.WriteLine("1011")
-          Ssw.WriteLine(Format(Pmd(1), "0.000") & " " & Format(Pmd(2), "0.000") & " " & Format(out(1), "0.000") & " " & _
-            Format(out(2), "0.000") & " " & Format(Pmd(3), "0.000") & " " & Format(out(3), "0.000") & " " & igx(1))
-        Else
-          If igx(2) <> 17 Then Return 1
-          a = trarc2(New Pnt(Pmd(1), Pmd(2)))
-          If a.R = 0 Then Return 1
-          a.toArray(w)
-          Ssw.WriteLine("-9988")
-          Ssw.WriteLine(Format(w(1), "0.000") & " " & Format(w(2), "0.000") & " " & Format(w(3), "0.000") & " " & w(4) & " " & _
-            Format(w(5), "0.000") & " " & Format(w(6), "0.000") & " " & Format(w(7), "0.000") & " " & Format(w(8), "0.000") & " " & _
-            Format(Pmd(3), "0.000") & " " & Format(out(3), "0.000"))
-        End If
-        movf(3, out, Pmd)
-      Loop
-      Return 0
+      w.WriteLine("1010")
+      w.WriteLine(ch)
+      Return NcWalk(sr, scale, Function(a) PlotRec(w, a))
     Catch ex As Exception
       Return 1
     Finally
       If sr IsNot Nothing Then sr.Close()
     End Try
+  End Function
+
+  'The record of the move Pmd -> out (a: its arc, Nothing for a straight move)
+  Private Function PlotRec(ByVal w As System.IO.TextWriter, ByVal a As Arc) As Boolean
+    Dim v(8) As Double
+    If a Is Nothing Then
+      w.WriteLine("1011")
+      w.WriteLine(Format(Pmd(1), "0.000") & " " & Format(Pmd(2), "0.000") & " " & Format(out(1), "0.000") & " " & _
+        Format(out(2), "0.000") & " " & Format(Pmd(3), "0.000") & " " & Format(out(3), "0.000") & " " & igx(1))
+    Else
+      a.toArray(v)
+      w.WriteLine("-9988")
+      w.WriteLine(Format(v(1), "0.000") & " " & Format(v(2), "0.000") & " " & Format(v(3), "0.000") & " " & v(4) & " " & _
+        Format(v(5), "0.000") & " " & Format(v(6), "0.000") & " " & Format(v(7), "0.000") & " " & Format(v(8), "0.000") & " " & _
+        Format(Pmd(3), "0.000") & " " & Format(out(3), "0.000"))
+    End If
+    Return True
+  End Function
+
+  ''' <summary>
+  ''' Reads NC blocks from sr up to M02/M30/M99 or the end and calls mv for every move from Pmd to out
+  ''' (mv(Nothing) straight, mv(arc) G02/G03), then advances Pmd. G92 only sets Pmd, straight moves under
+  ''' 0.01 are skipped, a G04 adds its dwell to NcTimeDw. Returns 1 on a bad word, an arc not buildable or
+  ''' not in G17, or mv False; else 0.
+  ''' </summary>
+  Private Function NcWalk(ByVal sr As System.IO.TextReader, ByVal scale As Double, ByVal mv As Func(Of Arc, Boolean)) As Integer
+    Dim work As String, a As Arc
+    Do
+      work = sr.ReadLine()
+      If work Is Nothing Then Return 0
+      If work = "" OrElse InStr("%(O", work.Substring(0, 1)) > 0 Then Continue Do
+      If Tka62(scale, work) = 1 Then Return 1
+      If igx(8) = 2 Or igx(8) = 30 Or igx(8) = 99 Then Return 0
+      If igx(6) = 4 Then NcTimeDw = NcTimeDw + ncDwell / 60
+      If igx(17) = 0 Then Continue Do
+      If igx(5) = 92 Then
+        movf(3, out, Pmd)
+        Continue Do
+      End If
+      a = Nothing
+      If igx(1) < 2 Then
+        If Math.Abs(Pmd(1) - out(1)) < 0.01 And Math.Abs(Pmd(2) - out(2)) < 0.01 _
+          And Math.Abs(Pmd(3) - out(3)) < 0.01 Then Continue Do
+      Else
+        If igx(2) <> 17 Then Return 1
+        a = trarc2(New Pnt(Pmd(1), Pmd(2)))
+        If a.R = 0 Then Return 1
+      End If
+      If Not mv(a) Then Return 1
+      movf(3, out, Pmd)
+    Loop
+  End Function
+
+  ' ---- GetNcTime の結果（分、mm）: FormNcTime が表示する ----
+  Public NcTimeAll As Double, NcTimeG00 As Double, NcTimeG01 As Double, NcTimeDw As Double '合計・早送り・切削・ドウェル
+  Public NcLenG00 As Double, NcLenG01 As Double '早送り・切削の距離
+
+  ''' <summary>
+  ''' Machining time of NC file path from (0, 0, Pmd(3)) (the caller sets Pmd(3) = RapidZ): G00 takes its
+  ''' slowest axis at FastX/FastY/FastZ times G00Hosei; G01/G02/G03 length / F times G01Hosei (a helix
+  ''' counts its Z rise); G04 its dwell. Returns 1 on error (missing file, F = 0 at a cut, a needed Fast* of
+  ''' 0 or less, an arc not buildable), else 0.
+  ''' </summary>
+  Public Function GetNcTime(ByVal path As String) As Integer
+    Dim sr As System.IO.StreamReader = Nothing, z As Double = Pmd(3)
+    NcTimeAll = 0 : NcTimeG00 = 0 : NcTimeG01 = 0 : NcTimeDw = 0 : NcLenG00 = 0 : NcLenG01 = 0
+    Try
+      sr = New System.IO.StreamReader(path)
+      NcReset()
+      Pmd(3) = z : hpp(3) = z
+      GetNcTime = NcWalk(sr, 1, AddressOf TimeMove)
+      NcTimeAll = NcTimeG00 + NcTimeG01 + NcTimeDw
+    Catch ex As Exception
+      GetNcTime = 1
+    Finally
+      If sr IsNot Nothing Then sr.Close()
+    End Try
+  End Function
+
+  'Adds the move Pmd -> out to the GetNcTime results
+  Private Function TimeMove(ByVal a As Arc) As Boolean
+    Dim d(3) As Double, fast() As Integer = {0, FastX, FastY, FastZ}, t As Double = 0, L As Double
+    For i As Integer = 1 To 3
+      d(i) = Math.Abs(out(i) - Pmd(i))
+      If igx(1) = 0 And d(i) > 0 Then
+        If fast(i) <= 0 Then Return False
+        t = Math.Max(t, d(i) / fast(i))
+      End If
+    Next
+    L = Math.Sqrt(d(1) * d(1) + d(2) * d(2) + d(3) * d(3))
+    If igx(1) = 0 Then
+      NcTimeG00 = NcTimeG00 + t * G00Hosei
+      NcLenG00 = NcLenG00 + L
+      Return True
+    End If
+    If ncF <= 0 Then Return False
+    If a IsNot Nothing Then
+      Dim v(8) As Double, a0 As Double, sw As Double
+      a.toArray(v)
+      ArcAngles(New Data(-9988, v), a0, sw)
+      L = Math.Sqrt((a.R * sw) ^ 2 + d(3) * d(3))
+    End If
+    NcLenG01 = NcLenG01 + L
+    NcTimeG01 = NcTimeG01 + L / ncF * G01Hosei
+    Return True
   End Function
 End Module
