@@ -2,6 +2,8 @@
 ''' Draws the tool path that ncplotX wrote to Curdr\File30 (record format: the note at NCModuleX.ncplotX)
 ''' with DispModule: the toolbar, views, toggles and drag zoom of FormGraphFigure. Feed moves are solid,
 ''' rapid moves dashed orange; the background follows ColorPtn (1 = black, else white).
+''' The other display forms (FormGraphAllColor, FormGraphProAra, FormGraphPreNCDisp) inherit it and fill
+''' moves in LoadMoves; a caller may also hand moves in before Show.
 ''' </summary>
 Public Class FormGraphDispNC1
     Dim icl, ictr, ixyz As Boolean
@@ -12,27 +14,19 @@ Public Class FormGraphDispNC1
     Dim theRectangle As New Rectangle(New Point(0, 0), New Size(0, 0))
     Dim startPoint As New Point
     Dim endPoint As New Point
-    ' 移動の一覧: (0) 0 早送り, 1 切削の直線 (1..6 = x1 y1 z1 x2 y2 z2), 2 円弧 (1..10 = dspArc の並び)
-    Dim moves As New List(Of Double())
+    ' 描画する移動: (0) 0 早送り, 1 切削の直線 (1..6 = x1 y1 z1 x2 y2 z2), 2 円弧 (1..10 = dspArc の並び);
+    ' (11) 色 ARGB（0 は既定の色）, (12) ブロックの色番号（1010 の次の行）
+    Public moves As New List(Of Double())
+    Public Legend As New List(Of KeyValuePair(Of String, Color)) '凡例（左上に色で書く）
+    Public ArcCentre As Boolean '円弧の中心に印
 
     Private Sub FormGraphDispNC1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        icl = True
-        ictr = True
-        ixyz = True
+        icl = ToolBtnCarline.Checked
+        ictr = ToolBtnCentLine.Checked
+        ixyz = ToolBtnAxis.Checked
         type = 1
         ia(1) = 0
         rot3dp(ia, angL)
-        Area1.clear()
-        Area1.pnt(0.0, 0.0, 0.0)
-        ReadPlot(Curdr & "\File30")
-        MaxMinArea(Area1)
-        Pwidth = PictureBox1.Width
-        Pheight = PictureBox1.Height
-        setscale(Pwidth, Pheight, 0.9)
-        If Scal > 1000 Then
-            MsgBox("倍率：" & Scal & "　大きすぎて描画できません。")
-            Me.Close()
-        End If
         If English Then
             Me.Text = "Display NC Data ( grid interval 10mm )"
             ToolDisplay.Text = "ReDraw"
@@ -41,26 +35,50 @@ Public Class FormGraphDispNC1
             ToolBtnAxis.Text = "  Axis  "
             ToolEnd.Text = "Close"
         End If
+        LoadMoves()
+        Area1.clear()
+        Area1.pnt(0.0, 0.0, 0.0)
+        For Each m In moves
+            If m(0) = 2 Then
+                Area1.pnt(m(1) - m(3), m(2) - m(3), m(7))
+                Area1.pnt(m(1) + m(3), m(2) + m(3), m(10))
+            Else
+                Area1.pnt(m(1), m(2), m(3))
+                Area1.pnt(m(4), m(5), m(6))
+            End If
+        Next
+        MaxMinArea(Area1)
+        Pwidth = PictureBox1.Width
+        Pheight = PictureBox1.Height
+        setscale(Pwidth, Pheight, 0.9)
+        If Scal > 1000 Then
+            MsgBox("倍率：" & Scal & "　大きすぎて描画できません。")
+            Me.Close()
+        End If
     End Sub
 
-    Private Sub ReadPlot(ByVal path As String)
+    Protected Overridable Sub LoadMoves()
+        moves = ReadPlot(Curdr & "\File30")
+    End Sub
+
+    ''' <summary>The moves of a plot file (1010 blocks of line/arc records, 2-D or 3-D, up to -9999 or the end).</summary>
+    Public Shared Function ReadPlot(ByVal path As String) As List(Of Double())
         Dim sr As New System.IO.StreamReader(path)
-        Dim code As String, w() As String
+        Dim code As String, w() As String, blk As Double = 0, moves As New List(Of Double())
         Do
             code = sr.ReadLine()
             If code Is Nothing Then Exit Do
             code = code.Trim()
             If code = "-9999" Then Exit Do
-            If code = "1010" Then sr.ReadLine() '色番号（１ファイルなので使わない）
+            If code = "1010" Then blk = Val(sr.ReadLine())
             If code <> "1011" And code <> "-9988" Then Continue Do
             w = sr.ReadLine().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-            Dim m(10) As Double
+            Dim m(12) As Double
+            m(12) = blk
             If code = "1011" Then
                 m(0) = IIf(w.Length >= 7, CDbl(w(w.Length - 1)), 1)
                 m(1) = CDbl(w(0)) : m(2) = CDbl(w(1)) : m(4) = CDbl(w(2)) : m(5) = CDbl(w(3))
                 If w.Length >= 6 Then m(3) = CDbl(w(4)) : m(6) = CDbl(w(5))
-                Area1.pnt(m(1), m(2), m(3))
-                Area1.pnt(m(4), m(5), m(6))
             Else
                 For i As Integer = 1 To 6
                     m(i) = CDbl(w(i - 1))
@@ -68,13 +86,12 @@ Public Class FormGraphDispNC1
                 m(8) = CDbl(w(6)) : m(9) = CDbl(w(7))
                 If w.Length >= 10 Then m(7) = CDbl(w(8)) : m(10) = CDbl(w(9))
                 m(0) = 2
-                Area1.pnt(m(1) - m(3), m(2) - m(3), m(7))
-                Area1.pnt(m(1) + m(3), m(2) + m(3), m(10))
             End If
             moves.Add(m)
         Loop
         sr.Close()
-    End Sub
+        Return moves
+    End Function
 
     Private Sub ToolDisplay_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolDisplay.Click
         grp = PictureBox1.CreateGraphics
@@ -115,11 +132,22 @@ Public Class FormGraphDispNC1
                 myPen.DashStyle = Drawing2D.DashStyle.Solid
                 myPen.Width = 2
             End If
+            If m(11) <> 0 Then myPen.Color = Color.FromArgb(CInt(m(11)))
             If m(0) = 2 Then
                 dspArc(m)
+                If ArcCentre Then
+                    Dim c As PointF = ScreenPoint(m(1), m(2), m(7))
+                    grp.DrawLine(myPen, c.X - 4, c.Y, c.X + 4, c.Y)
+                    grp.DrawLine(myPen, c.X, c.Y - 4, c.X, c.Y + 4)
+                End If
             Else
                 GoLine({0, m(1), m(2), m(3)}, {0, m(4), m(5), m(6)})
             End If
+        Next
+        For i As Integer = 0 To Legend.Count - 1
+            Using b As New SolidBrush(Legend(i).Value)
+                grp.DrawString(Legend(i).Key, ToolStrip1.Font, b, 8, 8 + 18 * i)
+            End Using
         Next
         myPen.DashStyle = Drawing2D.DashStyle.Solid
         myPen.Width = 1

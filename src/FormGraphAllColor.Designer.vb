@@ -1,0 +1,21 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormGraphAllColor
+    Inherits FormGraphDispNC1
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'ツールバーと描画面は FormGraphDispNC1 から受け継ぎます。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'FormGraphAllColor
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.ClientSize = New System.Drawing.Size(953, 744)
+        Me.Name = "FormGraphAllColor"
+        Me.Text = "ＮＣデータ全部作図　（カーライン　ピッチ1０ｍｍ）"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class
