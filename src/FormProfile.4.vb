@@ -540,7 +540,8 @@ Partial Public Class FormProfile
 
 
         If je = 0 Then
-            NcOut00(j1, j2, i6)
+            ' From P1 on: past Kno1 when P1 is its end, else Kno1's rest from PtA.
+            NcOut00Y(If(P1 = 0 And (i3 = 0 Or i5 <> i3), j1 + 1, j1), j2, PtA, i6)
 
         Else
             NcOut4X(kk, j2, PtA)
