@@ -776,9 +776,9 @@ Partial Public Class FormProfile
             Dim ipos As Integer
 
             fn = txtNCdata.Text
-            ' FileName is a full path, so the folder is everything before the last backslash,
+            ' FileName is a full path, so the folder is everything before the last \ (/ under Mono),
             ' without it. For example, D:\jobs\a.nc gives D:\jobs.
-            ipos = fn.LastIndexOf("\")
+            ipos = fn.LastIndexOfAny("\/".ToCharArray())
             txtDir.Text = fn.Substring(0, ipos)
         End If
     End Sub

@@ -401,7 +401,7 @@ Partial Public Class FormProfile
         Dim Rnum As Integer
         Rnum = DataGridView1.CurrentCell.RowIndex
         Dim mysnd As Object
-        mysnd = "False " 'string
+        mysnd = "False" 'string (Mono's CBool does not take "False ")
         ' The new row goes above the current row. The single value fills column 0 only.
         DataGridView1.Rows.Insert(Rnum, mysnd)
 

@@ -23,7 +23,7 @@ Partial Public Class FormProfile
 
             Exit Sub
         End If
-        FileNameFull = txtDir.Text & "\" & a
+        FileNameFull = IO.Path.Combine(txtDir.Text, a) 'the editor gets this folder's own separator
         If Not IO.File.Exists(FileNameFull) Then
             If English Then
                 MsgBox("There is not a File.", , "Error")
