@@ -6,7 +6,7 @@ Public Class FormGraphAllColor
 
     Protected Overrides Sub LoadMoves()
         If English Then Me.Text = "Display All NC Data ( grid interval 10mm )"
-        If moves.Count > 0 Then Return
+        If moves IsNot Nothing Then Return
         moves = ReadPlot(Curdr & "\File20")
         For Each m In moves
             m(11) = NcPen(CInt(m(12))).ToArgb()
@@ -19,7 +19,7 @@ Public Class FormGraphAllColor
     ''' </summary>
     Public Shared Function NcPen(ByVal i As Integer) As Color
         If NcColorNo > 0 AndAlso NcColor(i Mod NcColorNo).A > 0 Then Return NcColor(i Mod NcColorNo)
-        Dim p() As Color = {Color.DodgerBlue, Color.LimeGreen, Color.Magenta, Color.DarkOrange, Color.Gold, Color.Crimson, Color.MediumPurple, Color.Teal}
+        Dim p() As Color = {Color.DodgerBlue, Color.LimeGreen, Color.Gold, Color.Crimson, Color.MediumPurple, Color.Teal, Color.Chocolate, Color.DeepPink}
         Return p(i Mod p.Length)
     End Function
 End Class

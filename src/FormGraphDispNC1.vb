@@ -3,7 +3,7 @@
 ''' with DispModule: the toolbar, views, toggles and drag zoom of FormGraphFigure. Feed moves are solid,
 ''' rapid moves dashed orange; the background follows ColorPtn (1 = black, else white).
 ''' The other display forms (FormGraphAllColor, FormGraphProAra, FormGraphPreNCDisp) inherit it and fill
-''' moves in LoadMoves; a caller may also hand moves in before Show.
+''' moves in LoadMoves.
 ''' </summary>
 Public Class FormGraphDispNC1
     Dim icl, ictr, ixyz As Boolean
@@ -16,7 +16,7 @@ Public Class FormGraphDispNC1
     Dim endPoint As New Point
     ' 描画する移動: (0) 0 早送り, 1 切削の直線 (1..6 = x1 y1 z1 x2 y2 z2), 2 円弧 (1..10 = dspArc の並び);
     ' (11) 色 ARGB（0 は既定の色）, (12) ブロックの色番号（1010 の次の行）
-    Public moves As New List(Of Double())
+    Public moves As List(Of Double())
     Public Legend As New List(Of KeyValuePair(Of String, Color)) '凡例（左上に色で書く）
     Public ArcCentre As Boolean '円弧の中心に印
 

@@ -44,4 +44,51 @@ Public Class NcDisplayTests
     Assert.Throws(Of ObjectDisposedException)(Sub() Ssw.WriteLine())
     Assert.Equal({"1011", "0.000 0.000 5.000 0.000 0.000 0.000 0"}, File.ReadAllLines(Curdr & "/File20"))
   End Sub
+
+  'DISPLAY of FormNCdisp: the colour (m(11)) of each move it hands the display
+  Private Shared Function Drawn(ByVal f As FormNCdisp) As Integer()
+    Dim got As List(Of Double()) = Nothing
+    Dim t As New Timer With {.Interval = 30}
+    AddHandler t.Tick,
+      Sub()
+        For Each o As Form In Application.OpenForms
+          If TypeOf o Is FormGraphAllColor Then got = CType(o, FormGraphAllColor).moves : o.Close() : Exit For
+        Next
+      End Sub
+    t.Start()
+    f.btnDisp.PerformClick()
+    t.Stop()
+    Return got.Select(Function(m) CInt(m(11))).ToArray()
+  End Function
+
+  'The ticked files only, each in its own colour (its rapid moves in ColorNC2 when its Tool Move is ticked); the table stays.
+  <Fact>
+  Public Sub OverlayFollowsTheTicks()
+    Curdr = TestUtil.NewFolder()
+    NcColorNo = 0 : DispMoto = 1 : DispNC1 = False : DispNC2 = True : ColorNC2 = Color.Orange
+    For i = 1 To 3
+      XFileN(i) = Nc(Curdr, i & ".nc", "G00X" & i & "0.|G01Y10.F100") : XCheckB(i) = i < 3 : XIdoH(i) = i = 2
+    Next
+    XFileN(4) = ""
+    Dim f As New FormNCdisp
+    f.Show()
+    Dim c = Function(k As Integer) FormGraphAllColor.NcPen(k).ToArgb()
+    Assert.Equal({c(0), Color.Orange.ToArgb(), c(1)}, Drawn(f))
+    f.DataGridView1(0, 0).Value = False
+    f.DataGridView1(0, 2).Value = True
+    Assert.Equal({Color.Orange.ToArgb(), c(1), c(2)}, Drawn(f))
+    f.Close()
+    Assert.Equal({False, True, True}, {XCheckB(1), XCheckB(2), XCheckB(3)})
+  End Sub
+
+  <Fact>
+  Public Sub OverlayOfAMissingFileGivesAMessage()
+    English = False
+    XFileN(1) = IO.Path.Combine(TestUtil.NewFolder(), "gone.nc") : XCheckB(1) = True : XFileN(2) = ""
+    Dim f As New FormNCdisp
+    f.Show()
+    Dim seen = Dialogs(Sub() f.btnDisp.PerformClick())
+    f.Close()
+    Assert.Equal("エラー: ファイルが存在しません。" & XFileN(1), seen.Single())
+  End Sub
 End Class
