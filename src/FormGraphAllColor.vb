@@ -1,13 +1,13 @@
 ''' <summary>
 ''' FormProfile's Disp All: every block of Curdr\File20 (1010, colour index, ncplotY's records) in its colour
-''' NcPen(index). FormNCdisp hands its moves in before Show instead.
+''' NcPen(index) (with no NcColor.ini yet, by its place in the file). FormNCdisp hands its moves in before Show instead.
 ''' </summary>
 Public Class FormGraphAllColor
 
     Protected Overrides Sub LoadMoves()
         If English Then Me.Text = "Display All NC Data ( grid interval 10mm )"
         If moves IsNot Nothing Then Return
-        moves = ReadPlot(Curdr & "\File20")
+        moves = ReadPlot(Curdr & "\File20", NcColorNo = 0) 'no colours yet: FormProfile writes index 0 for every block
         For Each m In moves
             m(11) = NcPen(CInt(m(12))).ToArgb()
         Next

@@ -61,16 +61,23 @@ Public Class FormGraphDispNC1
         moves = ReadPlot(Curdr & "\File30")
     End Sub
 
-    ''' <summary>The moves of a plot file (1010 blocks of line/arc records, 2-D or 3-D, up to -9999 or the end).</summary>
-    Public Shared Function ReadPlot(ByVal path As String) As List(Of Double())
+    ''' <summary>
+    ''' The moves of a plot file (1010 blocks of line/arc records, 2-D or 3-D, up to -9999 or the end); m(12) is the
+    ''' block's colour index, or with ordinal its number from 0.
+    ''' </summary>
+    Public Shared Function ReadPlot(ByVal path As String, Optional ByVal ordinal As Boolean = False) As List(Of Double())
         Dim sr As New System.IO.StreamReader(path)
-        Dim code As String, w() As String, blk As Double = 0, moves As New List(Of Double())
+        Dim code As String, w() As String, blk As Double = 0, n As Integer = -1, moves As New List(Of Double())
         Do
             code = sr.ReadLine()
             If code Is Nothing Then Exit Do
             code = code.Trim()
             If code = "-9999" Then Exit Do
-            If code = "1010" Then blk = Val(sr.ReadLine())
+            If code = "1010" Then
+                n = n + 1
+                blk = Val(sr.ReadLine())
+                If ordinal Then blk = n
+            End If
             If code <> "1011" And code <> "-9988" Then Continue Do
             w = sr.ReadLine().Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             Dim m(12) As Double
