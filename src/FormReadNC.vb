@@ -29,7 +29,7 @@ Public Class FormReadNC
         Dim n As Integer
         ' InStrRev is 1-based, so n is also the 0-based index of the first character of the name.
         ' Example: "C:\nc\a.nc" gives n = 6, name "a.nc_Data" and folder "C:\nc".
-        n = InStrRev(txtNCdata.Text, "\")
+        n = Math.Max(InStrRev(txtNCdata.Text, "\"), InStrRev(txtNCdata.Text, "/")) 'the file dialog gives / under Mono
         txtName.Text = txtNCdata.Text.Substring(n) + "_Data"
         ' Without a backslash n is 0, and Substring(0, -1) would throw.
         If DirChkBox.Checked AndAlso n > 0 Then

@@ -8,7 +8,7 @@ Public Class NcReadTests
     Dim t = Text.RegularExpressions.Regex.Replace(body, "\{(\d+)\}", Function(m) CStr(CLng(CDbl(m.Groups(1).Value) / unit)))
     Dim path = IO.Path.Combine(dir, "prog.nc")
     File.WriteAllText(path, t.Replace("|", vbLf))
-    Return path.Replace("/", "\")
+    Return path 'as the file dialog gives it
   End Function
 
   ''' <summary>FormReadNC shown with the NC file and output beside it (as the user picks them), minimum unit by Tani.</summary>
