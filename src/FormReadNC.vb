@@ -29,7 +29,7 @@ Public Class FormReadNC
         Dim n As Integer
         ' InStrRev is 1-based, so n is also the 0-based index of the first character of the name.
         ' Example: "C:\nc\a.nc" gives n = 6, name "a.nc_Data" and folder "C:\nc".
-        n = InStrRev(txtNCdata.Text, "\")
+        n = Math.Max(InStrRev(txtNCdata.Text, "\"), InStrRev(txtNCdata.Text, "/")) 'the file dialog gives / under Mono
         txtName.Text = txtNCdata.Text.Substring(n) + "_Data"
         ' Without a backslash n is 0, and Substring(0, -1) would throw.
         If DirChkBox.Checked AndAlso n > 0 Then
@@ -258,6 +258,7 @@ Public Class FormReadNC
         movf(3, hpp, Pmd)
         az = 0
         bz = 0
+        iofc = 0 : iofs = 0
         itype = 1
         ' The first element of the program starts at (0, 0).
         LL1.EP = New Pnt(0, 0)
@@ -269,6 +270,7 @@ Public Class FormReadNC
             If work Is Nothing Then Exit Do
 
             ncLen = Len(work)
+            If ncLen = 0 Then Continue Do
 
             i = 0
             Dim ms As Char = CStr(work.Substring(i, 1))
