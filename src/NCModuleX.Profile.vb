@@ -268,7 +268,7 @@ Partial Module NCModuleX
   End Function
 
   Private Sub Log(ByVal s As String)
-    If DebugZ IsNot Nothing Then DebugZ.WriteLine(s)
+    If DebugZ IsNot Nothing AndAlso DebugZ.BaseStream IsNot Nothing Then DebugZ.WriteLine(s)
   End Sub
 
   'Lets the progress window take Esc now and then; True when the search is to stop.
