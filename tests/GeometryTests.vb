@@ -52,6 +52,8 @@ Public Class GeometryTests
     Assert.Equal(2, New Line(0, 0, 10, 0).intLC(New Arc(New Pnt(5, 0), 2, 3, New Pnt(7, 0), New Pnt(3, 0)).toCir(), p1, p2))
     Near(3, 0, p1)
     Near(7, 0, p2)
+    nerpt(New Pnt(8, 1), p1, p2)
+    Near(7, 0, p1)
     Dim a As New Arc(New Pnt(8, 3), 5, 3, New Pnt(8, -2), New Pnt(13, 3))
     Assert.Equal(3, New Line(0, 0, 10, 0).intLA(a, p1, p2))
     Near(12, 0, p1)
