@@ -28,8 +28,9 @@ Public Class StartTests
 
   <Fact>
   Public Sub MenuStartsWithoutIniAndRoundTripsItsSettings()
-    Dim ini = Beside("BrideTo.ini")
+    Dim ini = Beside("BrideTo.ini"), dir = Curdr, data = DataFile, editor = UseEditor, fx = FastX, g1 = G01Hosei
     Assert.False(File.Exists(ini))
+    DataFile = "C:\Data" 'as a new program starts
     Try
       ' A first run: the menu opens and closes without a message and leaves BrideTo.ini.
       Dim m As New FormMenu
@@ -59,6 +60,8 @@ Public Class StartTests
       For Each n In {"BrideTo.ini", "NCdataPre.ini", "NCdataMid.ini", "NCdataMid2.ini", "NCdataPost.ini"}
         File.Delete(Beside(n))
       Next
+      ' The menu and the settings form point Curdr beside the program; the other tests want the settings as they were.
+      Curdr = dir : DataFile = data : UseEditor = editor : FastX = fx : G01Hosei = g1 : ExcelSw = 0
     End Try
   End Sub
 End Class
