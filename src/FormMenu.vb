@@ -59,9 +59,8 @@ Public Class FormMenu
          File.WriteLine(ColorPtn.ToString)
          File.WriteLine(ExcelSw, ToString)    '1
          ' Example: for DataFile "C:\a\b.nc", InStrRev gives 5 (1-based), Substring(5) gives
-         ' "b.nc" and Substring(0, 4) gives "C:\a". With no backslash, i is 0, Substring(0, -1)
-         ' throws, and the lines after it are not written.
-         Dim i As Integer = InStrRev(DataFile, "\")         '最後の\までの文字数
+         ' "b.nc" and Substring(0, 4) gives "C:\a".
+         Dim i As Integer = Math.Max(InStrRev(DataFile, "\"), InStrRev(DataFile, "/")) '最後の\か/までの文字数
          FileName = DataFile.Substring(i)             '後の文字列がファイル名
          DirName = DataFile.Substring(0, i - 1)       'ファイル名を除くパス名
          File.WriteLine(NCstrg)                       'NCデータ格納文字列数

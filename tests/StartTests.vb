@@ -43,13 +43,13 @@ Public Class StartTests
       m = New FormMenu
       Assert.Empty(Dialogs(Sub()
                              m.Show()
-                             UseEditor = "xterm -e vi" : FastX = 1234 : G01Hosei = 1.5 : ExcelSw = 1 : DataFile = "\work\parts\a.dat"
+                             UseEditor = "xterm -e vi" : FastX = 1234 : G01Hosei = 1.5 : ExcelSw = 1 : DataFile = "/work/parts/a.dat"
                              m.Close()
                            End Sub))
       UseEditor = "" : FastX = 0 : G01Hosei = 0 : ExcelSw = 0 : DataFile = ""
       m = New FormMenu
       m.Show()
-      Assert.Equal({"xterm -e vi", "1234", "1.5", "1", "\work\parts\a.dat"},
+      Assert.Equal({"xterm -e vi", "1234", "1.5", "1", "/work/parts\a.dat"},
                    {UseEditor, CStr(FastX), CStr(G01Hosei), CStr(ExcelSw), DataFile})
       ' Behind the check: Parameter opens the settings form; the other windows wait for the licence.
       Dim seen = Dialogs(Sub() m.btnSet.PerformClick())
