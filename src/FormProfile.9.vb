@@ -234,10 +234,11 @@ Partial Public Class FormProfile
             ' OutFile must be set before ShowDialog so the preview reads File10.
             OutFile = Curdr & "\File10"
             FormGraphX.ShowDialog()
-            DebugZ.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            DebugZ.Close()
         End Try
 
     End Sub
