@@ -319,6 +319,7 @@ Partial Public Class FormProfile
             End If
             FN = OpenFileDialog1.FileName
             ssr = New System.IO.StreamReader(FN)
+            DataGridView1.Rows.Clear()
 
             NumN = 0
             Do

@@ -594,6 +594,7 @@ sk10:
             FilePath = OpenFileDialog1.FileName
             DispModule.Ssr = New System.IO.StreamReader(FilePath)
             kk = 0
+            DataGridView1.Rows.Clear()
             While (True)
                 ss = Ssr.ReadLine
                 If ss Is Nothing Then Exit While

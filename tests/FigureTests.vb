@@ -123,8 +123,7 @@ Public Class FigureTests
     f.OpenFileDialog1.InitialDirectory = Curdr
     TestUtil.Dialogs(Sub() f.btnWrite.PerformClick(), "Save")
     Assert.Equal({"|1|2|0.5|||||||", "|3|4||||||||"}, File.ReadAllLines(Curdr & "/ZUKEI_TEIGI"))
-    f.btnClear.PerformClick()
-    Assert.Equal("", Grid(f))
+    f.DataGridView1.Rows.Add(Nothing, "5", "6") 'Read Data replaces a grid longer than the file
     Assert.Contains("BRIDETO: 2 件読み込みました。", TestUtil.Dialogs(Sub() f.btnRead.PerformClick(), "Open"))
     Assert.Equal("1 2 0.5;3 4 ", Grid(f))
     f.DataGridView1.CurrentCell = f.DataGridView1(1, 0)

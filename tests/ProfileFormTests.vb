@@ -180,6 +180,19 @@ Public Class ProfileFormTests
 
   ' Interfere checks the row's program with the radius less DecRad: a clean one says ok, another lists
   ' the interference in DialogMessage.
+  ' A refused preview closes its log, so the next preview and START open it again.
+  <Fact>
+  Public Sub PreviewRefusedThenPreviewAndStartWork()
+    Dim f = Open(Notch, Tool("a.nc", "5"))
+    f.DataGridView1.CurrentCell = f.DataGridView1(2, 0)
+    f.txtZrapid.Text = ""
+    Assert.Equal({"エラー！: 空白のデータがあります。"}, TestUtil.Dialogs(Sub() f.btnBefore.PerformClick()))
+    f.txtZrapid.Text = "50"
+    Assert.StartsWith("データ作成前干渉位置表示", TestUtil.Dialogs(Sub() f.btnBefore.PerformClick()).Single())
+    Assert.Equal({"確認: 完了！"}, TestUtil.Dialogs(Sub() f.btnExe.PerformClick()))
+    f.Close()
+  End Sub
+
   <Fact>
   Public Sub InterfereMarksTheRowAndListsTheMessages()
     Dim f = Open(Notch, Tool("a.nc", "5"))
@@ -205,8 +218,9 @@ Public Class ProfileFormTests
     f.OpenFileDialog1.InitialDirectory = Curdr
     TestUtil.Dialogs(Sub() f.btnWrite.PerformClick(), "Save")
     Assert.Equal({"False||a.nc|5|False|10|8|1|1000|300|0|5|False|2", "False||b.nc|3|True|10|8|1|1000|300|0|5|False|2"}, Lines("ProfileTOOL"))
-    f.btnClear.PerformClick()
+    f.DataGridView1.Rows.Add() 'Read Data replaces a grid longer than the file
     Assert.Contains("BRIDETO: 2 件読み込みました。", TestUtil.Dialogs(Sub() f.btnRead.PerformClick(), "Open"))
+    Assert.Equal(3, f.DataGridView1.RowCount) 'the file's rows and the new row
     f.DataGridView1.CurrentCell = f.DataGridView1(2, 1)
     f.btnCopy.PerformClick()
     f.btnInsert.PerformClick()
