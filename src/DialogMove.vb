@@ -3,8 +3,16 @@ Option Strict On
 Public Class DialogMove
 
   Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-    ' CDbl uses the current culture's decimal mark and throws on empty or non-numeric text. The
-    ' caller reads the shift from Xmove and Ymove.
+    ' CDbl uses the current culture's decimal mark. Empty or non-numeric text is refused and the
+    ' dialog stays open. The caller reads the shift from Xmove and Ymove.
+    If Not IsNumeric(Me.txtXmove.Text) Or Not IsNumeric(Me.txtYmove.Text) Then
+      If English = True Then
+        MsgBox("Enter a number.", MsgBoxStyle.OkOnly, "Error!")
+      Else
+        MsgBox("数値を入力してください。", MsgBoxStyle.OkOnly, "エラー！")
+      End If
+      Exit Sub
+    End If
     Xmove = CDbl(Me.txtXmove.Text)
     Ymove = CDbl(Me.txtYmove.Text)
     Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -4,6 +4,15 @@ Public Class DialogRotate
 
   Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
     ' The caller turns the points about (Xmove, Ymove) by Angle degrees, counter-clockwise positive.
+    ' Empty or non-numeric text is refused and the dialog stays open.
+    If Not IsNumeric(Me.txtXmove.Text) Or Not IsNumeric(Me.txtYmove.Text) Or Not IsNumeric(Me.txtAngle.Text) Then
+      If English = True Then
+        MsgBox("Enter a number.", MsgBoxStyle.OkOnly, "Error!")
+      Else
+        MsgBox("数値を入力してください。", MsgBoxStyle.OkOnly, "エラー！")
+      End If
+      Exit Sub
+    End If
     Xmove = CDbl(Me.txtXmove.Text)
     Ymove = CDbl(Me.txtYmove.Text)
     Angle = CDbl(Me.txtAngle.Text)

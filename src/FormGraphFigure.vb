@@ -287,6 +287,8 @@ Public Class FormGraphFigure
         End If
         Dim myPicture As Control = CType(sender, Control)
         startPoint = myPicture.PointToScreen(New Point(e.X, e.Y))
+        ' The end of an earlier short drag must not pair with this press.
+        endPoint = New Point(0, 0)
 
       End Sub
     Private Sub PictureBox1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove

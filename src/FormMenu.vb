@@ -88,23 +88,26 @@ Public Class FormMenu
          If System.IO.File.Exists(Curdr & "\BrideTo.ini") Then
             Dim File As System.IO.StreamReader
             File = New System.IO.StreamReader(Curdr & "\BrideTo.ini")
-            UseEditor = File.ReadLine
-            ' A non-numeric line throws, so the English labels below are not applied.
-            FastX = CInt(File.ReadLine)
-            FastY = CInt(File.ReadLine)
-            FastZ = CInt(File.ReadLine)
-            G00Hosei = CDbl(File.ReadLine)
-            G01Hosei = CDbl(File.ReadLine)
-            DecRad = CDbl(File.ReadLine)
-            ColorPtn = CInt(File.ReadLine)
-            ExcelSw = CInt(File.ReadLine)
-            NCstrg = File.ReadLine
-            DirName = File.ReadLine    '2
-            FileName = File.ReadLine    '3
-            ReadFlag = CInt(File.ReadLine) '4
-            Tani = CInt(File.ReadLine)  '5
-            DirFlag = CInt(File.ReadLine) '6
-            File.Close()
+            ' A non-numeric line throws, so the English labels below are not applied; Using still
+            ' closes the file, so closing the menu can write it again.
+            Using File
+               UseEditor = File.ReadLine
+               FastX = CInt(File.ReadLine)
+               FastY = CInt(File.ReadLine)
+               FastZ = CInt(File.ReadLine)
+               G00Hosei = CDbl(File.ReadLine)
+               G01Hosei = CDbl(File.ReadLine)
+               DecRad = CDbl(File.ReadLine)
+               ColorPtn = CInt(File.ReadLine)
+               ExcelSw = CInt(File.ReadLine)
+               NCstrg = File.ReadLine
+               DirName = File.ReadLine    '2
+               FileName = File.ReadLine    '3
+               ReadFlag = CInt(File.ReadLine) '4
+               Tani = CInt(File.ReadLine)  '5
+               DirFlag = CInt(File.ReadLine) '6
+               File.Close()
+            End Using
             ' Rebuilds the same path that FormClosing split into DirName and FileName.
             DataFile = DirName & "\" & FileName
          End If

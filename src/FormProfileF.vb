@@ -77,6 +77,16 @@ sk1:
             ' VB compares Nothing as equal to "", so both empty cells and the grid's blank new row
             ' end the list here.
             If txtXV = "" And txtYV = "" And txtBX = "" And txtBY = "" And txtAng = "" Then Exit For
+            For Each txtV As String In New String() {txtXV, txtYV, txtCorner, txtBX, txtBY, txtAng, txtBXV, txtBYV, txtAng2}
+                If txtV <> "" And Not IsNumeric(txtV) Then
+                    If English = True Then
+                        MsgBox("No." & (I + 1) & "  There is a value that is not a number.", MsgBoxStyle.OkOnly, "Error!")
+                    Else
+                        MsgBox((I + 1) & " 行目に数値でない値があります。", MsgBoxStyle.OkOnly, "エラー！")
+                    End If
+                    Return False
+                End If
+            Next
             If txtCorner = "" Then
                 CRD = 0
             Else
@@ -334,7 +344,8 @@ sk10:
                     pnp(1) = Xvv(1)
                     pnp(2) = Yvv(I)
                 Else
-                    If Rvv(I) = 0 Then
+                    ' The last point has no line after it, so its corner R is not used.
+                    If Rvv(I) = 0 Or I = Num Then
                         file.WriteLine("1011")
                         file.WriteLine(Format(pnp(1), "0.000") & " " & Format(pnp(2), "0.000") & " " & Format(Xvv(I), "0.000") & " " & Format(Yvv(I), "0.000"))
                         pnp(1) = Xvv(I)
@@ -389,7 +400,7 @@ sk10:
                         Else
                             'Ｒ＜０
                             If Rvv(I) < 0 Then
-                                If Rvv(I) = Rvv(I + 1) Then
+                                If Rvv(I) = Rvv(I + 1) And I + 1 < Num Then
                                     '前の線分），後ろの線分（コーナから），
                                     Ln1 = New Line(Xvv(I - 1), Yvv(I - 1), Xvv(I), Yvv(I))
                                     Ln2 = New Line(Xvv(I), Yvv(I), Xvv(I + 1), Yvv(I + 1))
@@ -622,7 +633,7 @@ sk10:
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
-            Ssr.Close()
+            If Ssr IsNot Nothing Then Ssr.Close()
             Exit Sub
         End Try
     End Sub
@@ -739,8 +750,8 @@ sk10:
         ff.Show()
     End Sub
     ''' <summary>
-    ''' The result of analysis2 is not checked; Num and the point arrays from it drive every
-    ''' transform. SelectFlag is set by FormTranse: 10 restores, 1 to 7 back up first, and 8 and 9
+    ''' Num and the point arrays from analysis2 drive every transform; when analysis2 fails, Num is
+    ''' set to 0 so only Undo can run. SelectFlag is set by FormTranse: 10 restores, 1 to 7 back up first, and 8 and 9
     ''' back up only after their dialog is confirmed.
     ''' </summary>
     Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
@@ -750,7 +761,7 @@ sk10:
         Dim RR(100) As Double
         Dim ind As Integer
         Dim X3, Y3, R3, Naname As Double
-        analysis2(1)
+        If analysis2(1) = False Then Num = 0
         SelectFlag = 0
         ft.ShowDialog()
         If SelectFlag = 10 Then
@@ -994,7 +1005,7 @@ sk10:
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
-            Ssr.Close()
+            If Ssr IsNot Nothing Then Ssr.Close()
             Exit Sub
         End Try
 

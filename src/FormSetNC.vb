@@ -3,8 +3,16 @@ Public Class FormSetNC
 
     '設定
     Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEnd.Click
-        ' CDbl throws on empty or non-numeric text before any setting changes, so the form stays
-        ' open with the old values.
+        ' Empty or non-numeric text is refused before any setting changes, so the form stays open
+        ' with the old values.
+        If Not IsNumeric(txtMinus.Text) Then
+            If English = True Then
+                MsgBox("Enter a number.", MsgBoxStyle.OkOnly, "Error!")
+            Else
+                MsgBox("数値を入力してください。", MsgBoxStyle.OkOnly, "エラー！")
+            End If
+            Exit Sub
+        End If
         DecRad = CDbl(txtMinus.Text)
 
         If RBblack.Checked = True Then

@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ''' <summary>Figure data (FormProfileF) and the drawing rules of DispModule (issue 4).</summary>
 Public Class FigureTests
   ''' <summary>Opens FormProfileF as FormMenu does, then points Curdr at a new temp folder and fills the grid.</summary>
@@ -38,6 +40,74 @@ Public Class FigureTests
                  File.ReadAllLines(Curdr & "/fig"))
     f.btnClear.PerformClick()
     Assert.Equal({"エラー！: 切削データがありません。"}, TestUtil.Dialogs(Sub() f.btnExe.PerformClick()))
+    f.Close()
+  End Sub
+
+  ' The last point has no line after it: its corner R, positive or a pair of equal negatives, is not used,
+  ' whatever points an earlier START left beyond it.
+  <Fact>
+  Public Sub StartIgnoresTheCornerOfTheLastPoint()
+    Dim f = Open({"0", "0"}, {"10", "0"}, {"10", "10"}, {"30", "10"}, {"30", "0"})
+    f.txtDir.Text = Curdr
+    f.txtFile.Text = "fig"
+    TestUtil.Dialogs(Sub() f.btnExe.PerformClick())
+    For Each rs In {"0 3", "-2 -2"}
+      f.btnClear.PerformClick()
+      f.DataGridView1.Rows.Add(Nothing, "0", "0")
+      f.DataGridView1.Rows.Add(Nothing, "10", "0", rs.Split(" "c)(0))
+      f.DataGridView1.Rows.Add(Nothing, "10", "10", rs.Split(" "c)(1))
+      TestUtil.Dialogs(Sub() f.btnExe.PerformClick(), "OK", "OK")
+      Assert.Equal({"1011", "0.000 0.000 10.000 0.000", "1011", "10.000 0.000 10.000 10.000", "-9999"}, File.ReadAllLines(Curdr & "/fig"))
+    Next
+    f.Close()
+  End Sub
+
+  ' A cell that is not a number, or a row that cannot be placed, is refused with a message: Disp Coord lists
+  ' nothing, and Change Data leaves the grid as it was; the move dialog keeps itself open.
+  <Fact>
+  Public Sub BadRowsAndMoveTextAreRefused()
+    Dim f = Open({"10", "2"}, {"abc", "5"})
+    Assert.Equal({"エラー！: 2 行目に数値でない値があります。"}, TestUtil.Dialogs(Sub() f.btnList.PerformClick()))
+    Assert.Empty(Application.OpenForms.OfType(Of FormList)())
+    f.DataGridView1(1, 1).Value = "5" : f.DataGridView1(2, 1).Value = ""
+    f.DataGridView1.Rows.Add(Nothing, "20", "5")
+    Assert.Equal({"エラー！: 主座標も補助座標もありません。", "データ変換: "}, TestUtil.Dialogs(Sub() f.btnEdit.PerformClick(), Nothing, "Ｘ反転"))
+    Assert.Equal("10 2 ;5  ;20 5 ", Grid(f))
+    f.Close()
+    Dim dm As New DialogMove
+    dm.Show()
+    dm.txtXmove.Text = "x"
+    Assert.Equal({"エラー！: 数値を入力してください。"}, TestUtil.Dialogs(Sub() dm.OK_Button.PerformClick()))
+    Assert.True(dm.Visible)
+    dm.Close()
+  End Sub
+
+  ' Disp Figure: a drag box zooms in whichever way it is drawn; a short drag and then a plain click do not.
+  <Fact>
+  Public Sub DragZoomsAndAClickDoesNot()
+    Dim f = Open({"0", "0"}, {"100", "0"}, {"100", "50"})
+    f.txtDir.Text = Curdr
+    f.txtFile.Text = "fig"
+    Dim scales As New List(Of Double)
+    Dim mouse = Sub(pb As PictureBox, name As String, x As Integer, y As Integer)
+                  GetType(Control).GetMethod("OnMouse" & name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(
+                    pb, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+                End Sub
+    TestUtil.DialogsTyping(Sub() f.btnDisp.PerformClick(),
+      Sub(w)
+        If Not TypeOf w Is FormGraphFigure Then Return
+        Dim pb = DirectCast(w, FormGraphFigure).PictureBox1
+        scales.Add(Scal)
+        For Each d In {({400, 300, 200, 150}), ({100, 100, 105, 104}), ({300, 300, 300, 300})}
+          mouse(pb, "Down", d(0), d(1))
+          If d(2) <> d(0) Then mouse(pb, "Move", d(2), d(3))
+          mouse(pb, "Up", d(2), d(3))
+          scales.Add(Scal)
+        Next
+      End Sub)
+    Assert.Equal(4, scales.Count)
+    Assert.True(scales(1) > scales(0) * 2, String.Join(" ", scales))
+    Assert.Equal(scales(1), scales(3))
     f.Close()
   End Sub
 

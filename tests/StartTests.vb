@@ -64,4 +64,19 @@ Public Class StartTests
       Curdr = dir : DataFile = data : UseEditor = editor : FastX = fx : G01Hosei = g1 : ExcelSw = 0
     End Try
   End Sub
+
+  ' Parameter refuses a minus value that is not a number and stays open with the old one.
+  <Fact>
+  Public Sub ParameterRefusesTextThatIsNotANumber()
+    Dim dir = Curdr, dec = DecRad
+    Dim s As New FormSetNC
+    s.Show()
+    Curdr = TestUtil.NewFolder() 'closing writes the NC snippets here
+    s.txtMinus.Text = "0.1mm"
+    Assert.Equal({"エラー！: 数値を入力してください。"}, Dialogs(Sub() s.btnEnd.PerformClick()))
+    Assert.True(s.Visible)
+    Assert.Equal(dec, DecRad)
+    s.Close()
+    Curdr = dir
+  End Sub
 End Class
