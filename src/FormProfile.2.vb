@@ -28,6 +28,15 @@ Partial Public Class FormProfile
             Return False
         End If
 
+        If Not IsNumeric(txtZrapid.Text) Or Not IsNumeric(txtZFchange.Text) Then
+            If English Then
+                MsgBox("Enter a number.", MsgBoxStyle.OkOnly, "Error!")
+            Else
+                MsgBox("数値を入力してください。", MsgBoxStyle.OkOnly, "エラー！")
+            End If
+            Return False
+        End If
+
         RapidZ = CDbl(txtZrapid.Text)
         If RapidZ < 0.0# Then
             If English Then
@@ -117,20 +126,31 @@ Partial Public Class FormProfile
 
             ' Columns 0 to 13 map in order onto the fields above. btnExe_Click reads them the same
             ' way, so the column order must match in both places.
-            Ari = CBool(DataGridView1(0, i).Value)
-            Kansho = CStr(DataGridView1(1, i).Value)
-            FileN = CStr(DataGridView1(2, i).Value)
-            ToolR = CDbl(DataGridView1(3, i).Value)
-            Yobi = CBool(DataGridView1(4, i).Value)
-            Kyori = CDbl(DataGridView1(5, i).Value)
-            AproR = CDbl(DataGridView1(6, i).Value)
-            Dbango = CInt(DataGridView1(7, i).Value)
-            Nspeed = CInt(DataGridView1(8, i).Value)
-            Nfeed = CInt(DataGridView1(9, i).Value)
-            Zvalue = CDbl(DataGridView1(10, i).Value)
-            Zdepth = CDbl(DataGridView1(11, i).Value)
-            Agaru = CBool(DataGridView1(12, i).Value)
-            Zpitch = CDbl(DataGridView1(13, i).Value)
+            ' A cell that does not convert stops the run with the row marked, as the checks below do.
+            Try
+                Ari = CBool(DataGridView1(0, i).Value)
+                Kansho = CStr(DataGridView1(1, i).Value)
+                FileN = CStr(DataGridView1(2, i).Value)
+                ToolR = CDbl(DataGridView1(3, i).Value)
+                Yobi = CBool(DataGridView1(4, i).Value)
+                Kyori = CDbl(DataGridView1(5, i).Value)
+                AproR = CDbl(DataGridView1(6, i).Value)
+                Dbango = CInt(DataGridView1(7, i).Value)
+                Nspeed = CInt(DataGridView1(8, i).Value)
+                Nfeed = CInt(DataGridView1(9, i).Value)
+                Zvalue = CDbl(DataGridView1(10, i).Value)
+                Zdepth = CDbl(DataGridView1(11, i).Value)
+                Agaru = CBool(DataGridView1(12, i).Value)
+                Zpitch = CDbl(DataGridView1(13, i).Value)
+            Catch ex As Exception
+                If English Then
+                    MessageBox.Show("No." & Format(j, "0") & "  There is a value that is not a number!", "Error")
+                Else
+                    MessageBox.Show(Format(j, "0") & "行　 数値でない値があります！", "エラー")
+                End If
+                DataGridView1(1, i).Value = "## Error ##"
+                Return False
+            End Try
 
             ' The table ends at the first row with a negative radius or a blank file name; later
             ' rows are ignored.
@@ -336,7 +356,7 @@ Partial Public Class FormProfile
                             Next
                             DebugZ.WriteLine(" ------------------------------------------------------------------------ ")
                             For j As Integer = 1 To NCLineNo
-                                IntNCLine2(j) = IntNCLine(i)
+                                IntNCLine2(j) = IntNCLine(j)
                             Next
                         Else
                             AllEnd = True

@@ -3,13 +3,13 @@ Partial Public Class FormProfile
     Inherits System.Windows.Forms.Form
 
     Private Sub ExcelList()
+        Dim APLLI As Object = Nothing
+        Dim Wbook As Object = Nothing
         Try
             Curdr = Application.StartupPath
             Dim SFILE As String = Curdr & "\ＮＣデータ作成リスト.xls"
-            Dim APLLI As Object
             APLLI = CreateObject("Excel.Application")
 
-            Dim Wbook As Object
             Wbook = APLLI.workbooks.Open(SFILE)
 
             Dim Xbook As Object
@@ -94,6 +94,9 @@ Partial Public Class FormProfile
             APLLI.Quit()
         Catch ex As Exception
             MsgBox(ex.Message)
+            ' Excel is quit without saving, so no hidden Excel stays running.
+            If Wbook IsNot Nothing Then Wbook.Close(False)
+            If APLLI IsNot Nothing Then APLLI.Quit()
         End Try
     End Sub
     Private Sub DataList()

@@ -20,8 +20,8 @@ Partial Public Class FormProfile
     ''' including Cancel.
     ''' </summary>
     Private Sub FormProfile_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        Dim sw As System.IO.StreamWriter
         Try
-            Dim sw As System.IO.StreamWriter
             Dim I, J As Integer
             'outout to Profile.ini
             sw = New System.IO.StreamWriter(Curdr & "\Profile.ini")
@@ -83,6 +83,7 @@ Partial Public Class FormProfile
 
 
         Catch ex As Exception
+            If sw IsNot Nothing Then sw.Close()
             If English Then
                 MsgBox(Curdr & "Profile.ini or ProfileData.ini file is can't Write." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "Error!")
             Else
@@ -110,83 +111,89 @@ Partial Public Class FormProfile
             'Profile.ini
             If System.IO.File.Exists(Curdr & "\Profile.ini") = True Then
                 Dim sr As New System.IO.StreamReader(Curdr & "\Profile.ini")
-                txtZrapid.Text = sr.ReadLine() '1 rad value
-                txtZFchange.Text = sr.ReadLine() '2 rad value
-                ComboBox2.Text = sr.ReadLine() '4 , 5
-                txtNCdata.Text = sr.ReadLine() '8
-                txtDir.Text = sr.ReadLine()  'folder
-                G92 = sr.ReadLine()
-                DirFlag2 = sr.ReadLine()
-                ' Any stored value other than 1 selects No. A missing line also lands here.
-                If G92 = 1 Then
-                    RdoBtnYes.Checked = True
-                Else
-                    RdoBtnNo.Checked = True
-                End If
-                If DirFlag2 = 1 Then
-                    DirChkBox.Checked = True
-                Else
-                    DirChkBox.Checked = False
-                End If
-                sr.Close()
+                Using sr
+                    txtZrapid.Text = sr.ReadLine() '1 rad value
+                    txtZFchange.Text = sr.ReadLine() '2 rad value
+                    ComboBox2.Text = sr.ReadLine() '4 , 5
+                    txtNCdata.Text = sr.ReadLine() '8
+                    txtDir.Text = sr.ReadLine()  'folder
+                    G92 = sr.ReadLine()
+                    DirFlag2 = sr.ReadLine()
+                    ' Any stored value other than 1 selects No. A missing line also lands here.
+                    If G92 = 1 Then
+                        RdoBtnYes.Checked = True
+                    Else
+                        RdoBtnNo.Checked = True
+                    End If
+                    If DirFlag2 = 1 Then
+                        DirChkBox.Checked = True
+                    Else
+                        DirChkBox.Checked = False
+                    End If
+                    sr.Close()
+                End Using
             End If
             'ProfileData.ini
             If System.IO.File.Exists(Curdr & "\ProfileData.ini") = True Then
                 Dim sr As New System.IO.StreamReader(Curdr & "\ProfileData.ini")
-                NumN = 0
-                Do
-                    linedata = sr.ReadLine
+                Using sr
+                    NumN = 0
+                    Do
+                        linedata = sr.ReadLine
 
-                    If linedata Is Nothing Then
-                        Exit Do
-                    Else
-                        ' A line with fewer than 14 fields, such as an empty one, throws on the
-                        ' indexing below. The Catch then skips the rest of the loading, including
-                        ' NcColor.ini and the English captions.
-                        sdata = linedata.Split("|")
-                        DataGridView1.Rows.Add()
-                        DataGridView1(0, NumN).Value = CBool(sdata(0))  'Base file
-                        DataGridView1(1, NumN).Value = sdata(1)         'Kansho
-                        DataGridView1(2, NumN).Value = sdata(2)         'File name
-                        DataGridView1(3, NumN).Value = sdata(3)         'Tool Rad
-                        DataGridView1(4, NumN).Value = CBool(sdata(4))   'Yobi
-                        DataGridView1(5, NumN).Value = sdata(5)         'Kyori
-                        DataGridView1(6, NumN).Value = sdata(6)         'Approach R
-                        DataGridView1(7, NumN).Value = sdata(7)         'D No.
-                        DataGridView1(8, NumN).Value = sdata(8)         'Speed
-                        DataGridView1(9, NumN).Value = sdata(9)         'feed
-                        DataGridView1(10, NumN).Value = sdata(10)       'Z value
-                        DataGridView1(11, NumN).Value = sdata(11)       'Z depth
-                        DataGridView1(12, NumN).Value = CBool(sdata(12))   'up
-                        DataGridView1(13, NumN).Value = sdata(13)       'pitch
-                        NumN = NumN + 1
-                    End If
-                Loop
-                sr.Close()
+                        If linedata Is Nothing Then
+                            Exit Do
+                        Else
+                            ' A line with fewer than 14 fields, such as an empty one, throws on the
+                            ' indexing below. The Catch then skips the rest of the loading, including
+                            ' NcColor.ini and the English captions.
+                            sdata = linedata.Split("|")
+                            DataGridView1.Rows.Add()
+                            DataGridView1(0, NumN).Value = CBool(sdata(0))  'Base file
+                            DataGridView1(1, NumN).Value = sdata(1)         'Kansho
+                            DataGridView1(2, NumN).Value = sdata(2)         'File name
+                            DataGridView1(3, NumN).Value = sdata(3)         'Tool Rad
+                            DataGridView1(4, NumN).Value = CBool(sdata(4))   'Yobi
+                            DataGridView1(5, NumN).Value = sdata(5)         'Kyori
+                            DataGridView1(6, NumN).Value = sdata(6)         'Approach R
+                            DataGridView1(7, NumN).Value = sdata(7)         'D No.
+                            DataGridView1(8, NumN).Value = sdata(8)         'Speed
+                            DataGridView1(9, NumN).Value = sdata(9)         'feed
+                            DataGridView1(10, NumN).Value = sdata(10)       'Z value
+                            DataGridView1(11, NumN).Value = sdata(11)       'Z depth
+                            DataGridView1(12, NumN).Value = CBool(sdata(12))   'up
+                            DataGridView1(13, NumN).Value = sdata(13)       'pitch
+                            NumN = NumN + 1
+                        End If
+                    Loop
+                    sr.Close()
+                End Using
             End If
 
             If System.IO.File.Exists(Curdr & "\NcColor.ini") = True Then
                 Dim sr As New System.IO.StreamReader(Curdr & "\NcColor.ini")
-                NumN = 0
-                Do
-                    linedata = sr.ReadLine
+                Using sr
+                    NumN = 0
+                    Do
+                        linedata = sr.ReadLine
 
-                    If linedata Is Nothing Then
-                        Exit Do
-                    Else
-                        ' The value is the signed ARGB integer written on closing. Opaque colours
-                        ' are negative, for example Color.White.ToArgb is -1, so it must be parsed
-                        ' as a signed Integer.
-                        llValue = CInt(linedata)
-                        ' NcColor must have room for every line in the file. NcColorNo keeps the
-                        ' count, and the save loop on closing writes exactly that many back.
-                        NcColor(NumN) = Color.FromArgb(llValue)
-                        NumN = NumN + 1
-                    End If
+                        If linedata Is Nothing Then
+                            Exit Do
+                        Else
+                            ' The value is the signed ARGB integer written on closing. Opaque colours
+                            ' are negative, for example Color.White.ToArgb is -1, so it must be parsed
+                            ' as a signed Integer.
+                            llValue = CInt(linedata)
+                            ' NcColor must have room for every line in the file. NcColorNo keeps the
+                            ' count, and the save loop on closing writes exactly that many back.
+                            NcColor(NumN) = Color.FromArgb(llValue)
+                            NumN = NumN + 1
+                        End If
 
-                Loop
-                NcColorNo = NumN
-                sr.Close()
+                    Loop
+                    NcColorNo = NumN
+                    sr.Close()
+                End Using
             End If
 
             ' Captions are only replaced for English. Otherwise the designer captions stay.
@@ -356,7 +363,7 @@ Partial Public Class FormProfile
 
         Catch ex As Exception
             MsgBox(ex.Message)
-            ssr.Close()
+            If ssr IsNot Nothing Then ssr.Close()
         End Try
     End Sub
 
@@ -569,6 +576,7 @@ Partial Public Class FormProfile
             sw.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            If sw IsNot Nothing Then sw.Close()
         End Try
     End Sub
 
@@ -611,7 +619,7 @@ Partial Public Class FormProfile
         Tani = 1 'mm単位
         TaniMm = 1.0
         'カッターＲ、干渉チェックカッターＲ
-        If DataGridView1(3, Rnum).Value = "" Then  'Rが記入されていない場合
+        If Not IsNumeric(DataGridView1(3, Rnum).Value) Then  'Rが記入されていない場合
             If English Then
                 MsgBox("There is not cutter Radius.", MsgBoxStyle.OkOnly, "Error")
             Else
@@ -620,8 +628,7 @@ Partial Public Class FormProfile
             Exit Sub
         End If
 
-        ' The cell text is converted to Double implicitly. Non-numeric text throws here, and this
-        ' handler has no Try.
+        ' The cell text is converted to Double implicitly; non-numeric text was refused above.
         Tolerance = DataGridView1(3, Rnum).Value
         If Tolerance <= 0.0 Then  'Rの値が0以下の場合
             If English Then

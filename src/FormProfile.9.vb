@@ -93,6 +93,11 @@ Partial Public Class FormProfile
         If ReadDataFlag = False Then
             DataFile = Me.txtNCdata.Text
             If ReadData() = False Then
+                If English Then
+                    btnDispAll.Text = "Disp All"
+                Else
+                    btnDispAll.Text = "全部作図"
+                End If
                 Exit Sub
             End If
         End If
@@ -122,9 +127,9 @@ Partial Public Class FormProfile
                         MessageBox.Show("エラーがあるので描画できません。", "確認")
                     End If
                     If English Then
-                        btnDispAll.Text = "All Display"
+                        btnDispAll.Text = "Disp All"
                     Else
-                        btnDispAll.Text = "選択ＮＣ表示"
+                        btnDispAll.Text = "全部作図"
                     End If
                     Exit Sub
                 End If

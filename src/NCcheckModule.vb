@@ -627,6 +627,8 @@ ends:
         ' The clash is logged and the run goes on, and ncchk still returns False at the end
         ' because ErrNO is above zero.
         If kakudo < 0 Then
+            ' A clash adds up to five messages; the list grows so a long program cannot overrun it.
+            If ErrNO + 5 > UBound(ErrMessage) Then ReDim Preserve ErrMessage(UBound(ErrMessage) + 1000)
             ErrNO = ErrNO + 1
             ErrMessage(ErrNO) = "干渉があります。 工具径補正 ＝ " & off
             If Ntype(1) > 0 Then
@@ -651,11 +653,14 @@ ends:
             offans = off1
             off2 = off1 : off3 = off
             ' Bisection between a passing radius off2 and a failing one off3, with each midpoint
-            ' truncated to 0.1. For example, off2 0.6 and off3 1.37 try 0.9. It stops once the gap
-            ' is under 0.15, about one 0.1 step, and offans keeps the last passing value.
+            ' truncated to 0.1. For example, off2 0.6 and off3 1.37 try 0.9. A midpoint that
+            ' truncates back to off2 tries one 0.1 step above it instead, so every trial narrows
+            ' the gap. It stops once the gap is under 0.15, about one 0.1 step, and offans keeps the
+            ' last passing value.
             Do
                 off1 = (off2 + off3) / 2
                 off1 = Fix(off1 * 10) * 0.1
+                If off1 <= off2 Then off1 = off2 + 0.1
                 If intfr2(off1) Then
                     offans = off1
                     off2 = off1

@@ -34,7 +34,7 @@ Namespace Global.Excel
             IO.File.WriteAllLines(Filename, Sheet.Rows.Select(Function(r) String.Join(ControlChars.Tab, r).TrimEnd(ControlChars.Tab)))
         End Sub
 
-        Public Sub Close()
+        Public Sub Close(Optional ByVal SaveChanges As Object = Nothing)
         End Sub
     End Class
 

@@ -87,17 +87,21 @@ Public Class NcReadTests
     Assert.True(File.Exists(IO.Path.Combine(outDir, "prog.nc")))
   End Sub
 
-  ' ncchk with tool radius 5 and minus value 0.5 (offset 4.5); the path goes round a square with G41.
+  ' ncchk with tool radius 5 and minus value 0.5 (offset 4.5) or 0.63 (4.37); the path goes round a square or
+  ' an inner arc of radius 2 or 4.25 with G41. The last message gives the largest radius in 0.1 steps that passes.
   <Theory>
-  <InlineData("G01G41X0Y0D01|Y40.|X30.|G02X40.Y30.R10.|G01Y0|X0|G40X-20.Y-20.", True, "")>
-  <InlineData("G01G41X0Y0D01|Y20.|G03X-2.Y22.I-2.J0|G01X-20.|G40Y40.", False, "干渉があります。 工具径補正 ＝ 4.5")>
-  <InlineData("G01G41X0Y0|Y40.|X40.|G40X50.", False, "オフセットモードに入る時、Ｄコードがありません。 ")>
-  Public Sub NcchkFindsInterferenceAndMissingD(ByVal path As String, ByVal ok As Boolean, ByVal first As String)
+  <InlineData("G01G41X0Y0D01|Y40.|X30.|G02X40.Y30.R10.|G01Y0|X0|G40X-20.Y-20.", 0.5, True, "", "")>
+  <InlineData("G01G41X0Y0D01|Y20.|G03X-2.Y22.I-2.J0|G01X-20.|G40Y40.", 0.5, False, "干渉があります。 工具径補正 ＝ 4.5", "工具径補正 2.2 でも干渉します。")>
+  <InlineData("G01G41X0Y0D01|Y20.|G03X-4.25Y24.25I-4.25J0|G01X-20.|G40Y40.", 0.63, False, "干渉があります。 工具径補正 ＝ 4.37", "工具径補正 4.2 まで通ります。")>
+  <InlineData("G01G41X0Y0|Y40.|X40.|G40X50.", 0.5, False, "オフセットモードに入る時、Ｄコードがありません。 ", "")>
+  Public Sub NcchkFindsInterferenceAndMissingD(ByVal path As String, ByVal decr As Double, ByVal ok As Boolean, ByVal first As String, ByVal last As String)
     Dim nc = WriteProg(TestUtil.NewFolder(), 1, "%|G90G92X0Y0Z50.|G00X-20.Y-20.|G01Z-3.F100|" & path & "|G00Z50.|M02")
     Curdr = IO.Path.GetDirectoryName(nc.Replace("\", "/"))
-    Assert.Equal(ok, ncchk(nc, 5, 0.5, 1))
+    Dim check = Threading.Tasks.Task.Run(Function() ncchk(nc, 5, decr, 1))
+    Assert.True(check.Wait(20000), "the check did not end")
+    Assert.Equal(ok, check.Result)
     Assert.Equal(first, ErrMessage(1))
-    If Not ok And first.StartsWith("干渉") Then Assert.Equal("工具径補正 2.2 でも干渉します。", ErrMessage(ErrNO))
+    If last <> "" Then Assert.Equal(last, ErrMessage(ErrNO))
   End Sub
 
   ' Tka62: words without a decimal point are scaled, with one they are not; X,Y,Z index out().

@@ -93,6 +93,7 @@ Public Class ProfileFormTests
 
   <Theory>
   <InlineData("txtZrapid", "", "エラー！: 空白のデータがあります。")>
+  <InlineData("txtZFchange", "2mm", "エラー！: 数値を入力してください。")>
   <InlineData("txtDir", "/none", "エラー！: 書き込みフォルダーがありません。")>
   <InlineData("ComboBox2", "選択", "方向が選択されていません。")>
   <InlineData("DecRad", "0", "エラー: 干渉チェックマイナス値が ０かマイナス値です。")>
@@ -221,6 +222,10 @@ Public Class ProfileFormTests
     f.DataGridView1.Rows.Add() 'Read Data replaces a grid longer than the file
     Assert.Contains("BRIDETO: 2 件読み込みました。", TestUtil.Dialogs(Sub() f.btnRead.PerformClick(), "Open"))
     Assert.Equal(3, f.DataGridView1.RowCount) 'the file's rows and the new row
+    Ssr = Nothing 'as at the program's start
+    Using held As New FileStream(Curdr & "/ProfileTOOL", FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+      Assert.Equal(2, TestUtil.Dialogs(Sub() f.btnRead.PerformClick(), "Open").Count) 'the file window, then why it cannot be read
+    End Using
     f.DataGridView1.CurrentCell = f.DataGridView1(2, 1)
     f.btnCopy.PerformClick()
     f.btnInsert.PerformClick()
@@ -299,6 +304,12 @@ Public Class ProfileFormTests
       Assert.True(g.RdoBtnYes.Checked)
       Assert.Equal(Color.Blue.ToArgb(), NcColor(1).ToArgb())
       g.Close()
+      ' An empty line stops the reading with a message; the file is closed, so closing writes it again.
+      File.AppendAllText(sp & names(1), vbLf)
+      g = New FormProfile
+      Assert.Contains("ProfileData.iniファイルが読めません。", TestUtil.Dialogs(Sub() g.Show()).Single())
+      Assert.Empty(TestUtil.Dialogs(Sub() g.Close()))
+      Assert.Equal({"False||a.nc|5|False|10|8|1|1000|300|0|5|False|2"}, File.ReadAllLines(sp & names(1)))
     Finally
       For Each n In names
         File.Delete(sp & n)
