@@ -90,7 +90,7 @@ Public Class Arc
     Friend Function OnArc(ByVal q As Pnt) As Boolean
         Return Sweep((_spt - _cpt).ang(), (q - _cpt).ang()) <= Span() + EPS
     End Function
-    '端点の左側の単位法線（ip 1:始点 2:終点）
+    '点 p における左側の単位法線
     Private Function LeftNormal(ByVal p As Pnt) As Pnt
         Dim u As Pnt = p - _cpt
         Dim L As Double = u.Leng()

@@ -51,7 +51,7 @@ Public Class FormColor
     Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellClick
 
         Dim iRow As Integer
-        Dim test As Color
+        Dim selColor As Color
 
         iRow = DataGridView1.CurrentCell.RowIndex
 
@@ -65,11 +65,11 @@ Public Class FormColor
                     DataGridView1.Rows.Add()
                 End If
 
-                test = ColorDialog1.Color
+                selColor = ColorDialog1.Color
 
                 DataGridView1.Item(0, iRow).Value = iRow + 1
-                DataGridView1.Item(1, iRow).Style.BackColor = test
-                DataGridView1.Item(2, iRow).Value = test
+                DataGridView1.Item(1, iRow).Style.BackColor = selColor
+                DataGridView1.Item(2, iRow).Value = selColor
             End If
         End If
 

@@ -23,13 +23,13 @@ Public Class FormDirSelect
 
     End Sub
 
-    Private Sub btnEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' SelFleFlag False tells the caller not to write, and DataFile is left unchanged.
         CommonModule.SelFleFlag = False
         Me.Close()
     End Sub
 
-    Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExe.Click
+    Private Sub btnExe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExe.Click
 
         BRIDETO.NCModuleX.DataFile = txtDir.Text & "\" & txtName.Text
         CommonModule.SelFleFlag = True

@@ -11,7 +11,7 @@ Public Class FormGraphFigure
     Dim endPoint As New Point
     Dim Pos1, Pos2 As Point
 
-    Private Sub FormGraphCirlce_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FormGraphFigure_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         icl = True
         ictr = True
         ixyz =True
@@ -51,9 +51,9 @@ Public Class FormGraphFigure
     End Sub
     Private Sub ToolDisplay_click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolDisplay.Click
         grp = PictureBox1.CreateGraphics
-        CirclePlot(0)
+        FigurePlot(0)
     End Sub
-    Private Sub CirclePlot( ByVal reset As Integer )
+    Private Sub FigurePlot( ByVal reset As Integer )
         grp.Clear(Color.Black)
         ' With reset = 1 the extent and scale are recomputed, which undoes any drag zoom. 0 keeps
         ' Scal, xp and yp as they are.
@@ -171,7 +171,7 @@ Public Class FormGraphFigure
         ia(1) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolXZ_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolXZ.Click
         ' type selects the grid plane for carln. Only the XZ and YZ views change it from 1.
@@ -180,7 +180,7 @@ Public Class FormGraphFigure
         ia(2) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolYZ_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolYZ.Click
         type = 3
@@ -189,7 +189,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolView1_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolView1.Click
         type = 1
@@ -198,7 +198,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolView1a_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolView1a.Click
         type = 1
@@ -207,7 +207,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolView2_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolView2.Click
         type = 1
@@ -216,7 +216,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolView3_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolView3.Click
         type = 1
@@ -225,7 +225,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolView3a_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolView3a.Click
         type = 1
@@ -234,7 +234,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolView4_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolView4.Click
         type = 1
@@ -243,7 +243,7 @@ Public Class FormGraphFigure
         ia(3) = 0
         rot3dp(ia, angL)
         grp = PictureBox1.CreateGraphics
-        CirclePlot(1)
+        FigurePlot(1)
     End Sub
     Private Sub ToolBtnCarline_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolBtnCarline.Click
         ' CheckOnClick flips Checked before Click is raised, so this reads the new state.
@@ -253,7 +253,7 @@ Public Class FormGraphFigure
             icl = False
         End If
         grp = PictureBox1.CreateGraphics
-        CirclePlot(0)
+        FigurePlot(0)
     End Sub
     Private Sub ToolBtnCentLine_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolBtnCentLine.Click
         If ToolBtnCentLine.Checked Then
@@ -262,7 +262,7 @@ Public Class FormGraphFigure
             ictr = False
         End If
         grp = PictureBox1.CreateGraphics
-        CirclePlot(0)
+        FigurePlot(0)
     End Sub
     Private Sub ToolBtnAxis_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolBtnAxis.Click
         If ToolBtnAxis.Checked Then
@@ -271,12 +271,12 @@ Public Class FormGraphFigure
             ixyz = False
         End If
         grp = PictureBox1.CreateGraphics
-        CirclePlot(0)
+        FigurePlot(0)
     End Sub
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
-        ' Paint uses CirclePlot(0), so a repaint keeps the current zoom and offset.
+        ' Paint uses FigurePlot(0), so a repaint keeps the current zoom and offset.
         grp = e.Graphics
-        CirclePlot(0)
+        FigurePlot(0)
     End Sub
     Private Sub ToolEnd_Click(ByVal sender As System.Object, ByVal e As System. EventArgs ) Handles ToolEnd.Click
         Me.Close()
@@ -362,7 +362,7 @@ Public Class FormGraphFigure
             xp = xs - cx * Scal
             yp = ys + y1 * Scal
             grp = PictureBox1.CreateGraphics
-            CirclePlot(0)
+            FigurePlot(0)
 
             ' (0,0) marks "no drag yet", so a later MouseUp without a fresh drag exits early.
             startPoint = New Point(0, 0)

@@ -588,7 +588,7 @@ Partial Public Class FormProfile
 
         Dim Rnum As Integer
         Dim NCFile As String
-        Dim Tolerance As Double
+        Dim ToolRadius As Double
         Dim TaniMm As Double
         Dim FN As String
 
@@ -629,8 +629,8 @@ Partial Public Class FormProfile
         End If
 
         ' The cell text is converted to Double implicitly; non-numeric text was refused above.
-        Tolerance = DataGridView1(3, Rnum).Value
-        If Tolerance <= 0.0 Then  'Rの値が0以下の場合
+        ToolRadius = DataGridView1(3, Rnum).Value
+        If ToolRadius <= 0.0 Then  'Rの値が0以下の場合
             If English Then
                 MsgBox("There is not cutter Radius.", MsgBoxStyle.OkOnly, "Error")
             Else
@@ -641,7 +641,7 @@ Partial Public Class FormProfile
 
         ' DecRad must be positive and smaller than the radius. With radius 5, DecRad 0.5 passes,
         ' while DecRad 5 fails because 5 - 5 = 0.
-        If DecRad <= 0.0 Or Tolerance - DecRad <= 0.0 Then
+        If DecRad <= 0.0 Or ToolRadius - DecRad <= 0.0 Then
             If English Then
                 MsgBox("[Minus value for interference] is greater than Cutter radisu or minus value.", MsgBoxStyle.OkOnly, "Error")
             Else
@@ -655,7 +655,7 @@ Partial Public Class FormProfile
         Dim FL As Boolean
         ' True means the check passed. The result goes into column 1, so it is saved with the row
         ' by Write Data and on closing.
-        FL = ncchk(NCFile, Tolerance, DecRad, TaniMm)
+        FL = ncchk(NCFile, ToolRadius, DecRad, TaniMm)
         If FL Then
             DataGridView1(1, Rnum).Value = "ok"
         Else

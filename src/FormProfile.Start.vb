@@ -258,8 +258,8 @@ Partial Public Class FormProfile
         FlagAbort = False
 
         Tani = 1 'ミリ指定
-        ' The same fixed roughness is passed to ncchk for every row.
-        Dim SurfaceRoughness As Double = 1.0#
+        ' ncchk reads every row's program in millimetres (the scale of numbers without a decimal point).
+        Dim TaniMm As Double = 1.0#
 
         If NcDataLine() = False Then
             DebugZ.Close()
@@ -382,7 +382,7 @@ Partial Public Class FormProfile
                 End If
 
                 ' *** 3次元　接触チェック　工具回転中心でチェック ***
-                If NCcheckModule.ncchk(FileDir & "\" & FileN, ToolR, DecRad, SurfaceRoughness) Then
+                If NCcheckModule.ncchk(FileDir & "\" & FileN, ToolR, DecRad, TaniMm) Then
                     DataGridView1(1, i).Value = "ok"
                 Else
                     DataGridView1(1, i).Value = "* Error *"

@@ -471,7 +471,7 @@ sk10:
     ''' Saves the folder and file names and the grid rows to files in the startup folder, in the
     ''' same pipe-separated format as btnWrite and stopping at the same blank row.
     ''' </summary>
-    Private Sub FormCirDown_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormProfileF_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             Dim file As New System.IO.StreamWriter(Curdr + "\EasyProfile2.ini")
             file.WriteLine(txtDir.Text)
@@ -510,7 +510,7 @@ sk10:
     ''' from it. Each saved row needs 11 fields; a shorter row throws, and the error is shown by the
     ''' Catch.
     ''' </summary>
-    Private Sub FormCirDown_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormProfileF_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Curdr = Application.StartupPath
         Try
             Dim ss As String

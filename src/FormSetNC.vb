@@ -96,14 +96,14 @@ Public Class FormSetNC
                 RBno.Checked = True
             End If
 
-            Dim sw As StreamReader
+            Dim sr As StreamReader
             Dim str As String
             Dim cnt As Integer
             If System.IO.File.Exists(Curdr & "\NCdataPre.ini") = True Then
-                sw = New StreamReader(Curdr & "\NCdataPre.ini")
+                sr = New StreamReader(Curdr & "\NCdataPre.ini")
                 cnt = 0
                 Do
-                    str = sw.ReadLine()
+                    str = sr.ReadLine()
                     If IsNothing(str) = False Then
                         ' Empty lines are skipped, so blank lines inside a snippet are lost on
                         ' reload. For example, "G90", "", "M03" comes back as "G90" and "M03"
@@ -120,14 +120,14 @@ Public Class FormSetNC
                         End If
                     End If
                 Loop Until str Is Nothing
-                sw.Close()
+                sr.Close()
             End If
 
             If System.IO.File.Exists(Curdr & "\NCdataMid.ini") = True Then
-                sw = New StreamReader(Curdr & "\NCdataMid.ini")
+                sr = New StreamReader(Curdr & "\NCdataMid.ini")
                 cnt = 0
                 Do
-                    str = sw.ReadLine()
+                    str = sr.ReadLine()
                     If IsNothing(str) = False Then
                         If str.Length > 0 Then
                             If cnt = 0 Then
@@ -139,14 +139,14 @@ Public Class FormSetNC
                         End If
                     End If
                 Loop Until str Is Nothing
-                sw.Close()
+                sr.Close()
             End If
 
             If System.IO.File.Exists(Curdr & "\NCdataMid2.ini") = True Then
-                sw = New StreamReader(Curdr & "\NCdataMid2.ini")
+                sr = New StreamReader(Curdr & "\NCdataMid2.ini")
                 cnt = 0
                 Do
-                    str = sw.ReadLine()
+                    str = sr.ReadLine()
                     If IsNothing(str) = False Then
                         If str.Length > 0 Then
                             If cnt = 0 Then
@@ -158,14 +158,14 @@ Public Class FormSetNC
                         End If
                     End If
                 Loop Until str Is Nothing
-                sw.Close()
+                sr.Close()
             End If
 
             If System.IO.File.Exists(Curdr & "\NCdataPost.ini") = True Then
-                sw = New StreamReader(Curdr & "\NCdataPost.ini")
+                sr = New StreamReader(Curdr & "\NCdataPost.ini")
                 cnt = 0
                 Do
-                    str = sw.ReadLine()
+                    str = sr.ReadLine()
                     If IsNothing(str) = False Then
                         If str.Length > 0 Then
                             If cnt = 0 Then
@@ -177,7 +177,7 @@ Public Class FormSetNC
                         End If
                     End If
                 Loop Until str Is Nothing
-                sw.Close()
+                sr.Close()
             End If
             '英語版表示
             If English = True Then

@@ -135,7 +135,7 @@ Partial Module NCModuleX
   End Sub
 
   ''' <summary>
-  ''' Offsets every piece to side lr (1 left, else right) by rad into ONcLin, and classes the vertex at
+  ''' Offsets every piece to side (1 left, else right) by rad into ONcLin, and classes the vertex at
   ''' its end in Flg2: 0 smooth or inside an arc, 1 convex, 2 concave, 3 a piece of an arc smaller than
   ''' the tool (collapsed). Clears KFlg, Kno and Kpt.
   ''' </summary>
@@ -256,7 +256,7 @@ Partial Module NCModuleX
 
   Private Els As List(Of El), Its As List(Of Itm), Crss As List(Of Crs), AtB() As List(Of Crs)
   Private SegIt() As Integer, SegA() As Double, SegB() As Double, SegOk() As Boolean, SegSeen() As Boolean
-  Private NSeg As Integer, MT As Integer, Found As List(Of NCKansho), Rd As Double, Sg As Double, CurPass As Integer, Tick As Integer
+  Private NSeg As Integer, NPart As Integer, Found As List(Of NCKansho), Rd As Double, Sg As Double, CurPass As Integer, Tick As Integer
 
   'Fraction of the sweep from a0 to the angle ang (a little below 0 just before the start)
   Private Function Frac(ByVal a0 As Double, ByVal sw As Double, ByVal ang As Double) As Double
@@ -389,7 +389,7 @@ Partial Module NCModuleX
         Its.Add(New Itm With {.Kind = 2, .Ix = i + 1, .P0 = offs(i).P1, .P1 = offs((i + 1) Mod nE).P0})
       End If
     Next
-    MT = Its.Count
+    NPart = Its.Count
     If Not closed Then
       Its.Add(New Itm With {.Kind = 5, .Arc = True, .C = Els(0).S, .R = Rd, .Sw = 2 * Math.PI})
       Its.Add(New Itm With {.Kind = 6, .Arc = True, .C = Els(nE - 1).E, .R = Rd, .Sw = 2 * Math.PI})
@@ -407,7 +407,7 @@ Partial Module NCModuleX
         If Its(idx(b)).Bx(0) > Its(idx(a)).Bx(1) + 0.000001 Then Exit For
         Dim i As Integer = Math.Min(idx(a), idx(b)), j As Integer = Math.Max(idx(a), idx(b))
         Dim A1 As Itm = Its(i), B1 As Itm = Its(j)
-        If B1.Bx(2) > A1.Bx(3) + 0.000001 Or B1.Bx(3) < A1.Bx(2) - 0.000001 Or i >= MT Then Continue For
+        If B1.Bx(2) > A1.Bx(3) + 0.000001 Or B1.Bx(3) < A1.Bx(2) - 0.000001 Or i >= NPart Then Continue For
         For Each h As Double() In Hits(A1, B1)
           Dim c As New Crs With {.X = New Pnt(h(2), h(3))}
           c.I(0) = i : c.I(1) = j
@@ -415,11 +415,11 @@ Partial Module NCModuleX
             c.T(s) = If(h(s) < 0.0000001, 0, If(h(s) > 0.9999999, 1, h(s)))
           Next
           If j = i + 1 And c.T(0) = 1 And c.T(1) = 0 Then Continue For 'the joint of neighbours
-          If closed And i = 0 And j = MT - 1 And c.T(0) = 0 And c.T(1) = 1 Then Continue For
-          If (B1.Kind = 5 And i = 0 And c.T(0) = 0) Or (B1.Kind = 6 And i = MT - 1 And c.T(0) = 1) Then Continue For
+          If closed And i = 0 And j = NPart - 1 And c.T(0) = 0 And c.T(1) = 1 Then Continue For
+          If (B1.Kind = 5 And i = 0 And c.T(0) = 0) Or (B1.Kind = 6 And i = NPart - 1 And c.T(0) = 1) Then Continue For
           Crss.Add(c)
           A1.Cut.Add(c.T(0))
-          If j < MT Then B1.Cut.Add(c.T(1))
+          If j < NPart Then B1.Cut.Add(c.T(1))
           'the crossing of two neighbours' offsets nearest their concave vertex is the corner G41/G42 makes
           Dim v As Integer = -1
           If A1.Kind = 0 And B1.Kind = 0 Then
@@ -439,18 +439,18 @@ Partial Module NCModuleX
     'pieces of T between the cuts, and whether the tool can stand there
     NSeg = 0
     Dim bEnd As Integer = -1 'the walk ends where the closing vertex's part begins
-    For i As Integer = 0 To MT - 1
+    For i As Integer = 0 To NPart - 1
       Dim cs As List(Of Double) = Its(i).Cut
       cs.Add(0) : cs.Add(1) : cs.Sort()
       For j As Integer = cs.Count - 1 To 1 Step -1
         If cs(j) - cs(j - 1) < 0.000000001 Then cs.RemoveAt(j)
       Next
       Its(i).S0 = NSeg : NSeg += cs.Count - 1
-      If closed And i = MT - 1 And Its(i).Kind <> 0 Then bEnd = Its(i).S0
+      If closed And i = NPart - 1 And Its(i).Kind <> 0 Then bEnd = Its(i).S0
     Next
     If bEnd < 0 Then bEnd = NSeg
     ReDim SegIt(NSeg), SegA(NSeg), SegB(NSeg), SegOk(NSeg), SegSeen(NSeg), AtB(NSeg)
-    For i As Integer = 0 To MT - 1
+    For i As Integer = 0 To NPart - 1
       Dim it As Itm = Its(i)
       For j As Integer = 0 To it.Cut.Count - 2
         Dim q As Integer = it.S0 + j
@@ -472,7 +472,7 @@ Partial Module NCModuleX
     For Each c As Crs In Crss
       For s As Integer = 0 To 1
         Dim it As Itm = Its(c.I(s))
-        If c.I(s) >= MT Then
+        If c.I(s) >= NPart Then
           c.B(s) = If(it.Kind = 5, -1, -2)
         Else
           Dim j As Integer = it.Cut.BinarySearch(c.T(s))
@@ -506,7 +506,7 @@ Partial Module NCModuleX
           Log("  free stretches left unreached after piece " & Els(Its(SegIt(q)).Ix).K1) : Exit For
         End If
       Next
-      Log("  parts " & MT & ", crossings " & Crss.Count & ", entries " & (Found.Count - n0))
+      Log("  parts " & NPart & ", crossings " & Crss.Count & ", entries " & (Found.Count - n0))
     End If
     If pv IsNot Nothing Then
       For v As Integer = 1 To 2

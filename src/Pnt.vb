@@ -27,12 +27,9 @@ Public Class Pnt
         PP(1) = PX
         PP(2) = PY
     End Sub
-    Public Function Init() As Pnt
-        Dim ux As Double, uy As Double
+    Public Function Unit() As Pnt
         Dim L As Double = Math.Sqrt(PX * PX + PY * PY)
-        ux = PX / L
-        uy = PY / L
-        Return New Pnt(ux, uy)
+        Return New Pnt(PX / L, PY / L)
 
     End Function
     Public Function Chgpnt(ByVal pnt1 As Pnt) As Pnt

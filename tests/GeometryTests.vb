@@ -30,7 +30,7 @@ Public Class GeometryTests
     Near(4, 0, ccw.offPnt(1, 1, 1))
     Near(6, 0, ccw.offPnt(1, 2, 1))
     Near(6, 0, New Arc(New Pnt(0, 0), 5, 2, New Pnt(5, 0), New Pnt(0, -5)).offPnt(1, 1, 1))
-    Near(0, 1, ccw.tanvec(1, 1).Init() + New Pnt(0, 2))
+    Near(0, 1, ccw.tanvec(1, 1).Unit() + New Pnt(0, 2))
     Near(-1, 0, ccw.tanvec(2, 2))
   End Sub
 
