@@ -250,8 +250,6 @@ Public Class Data
   ''' DataA and DataB must already exist. For any other Flag both are left unchanged.
   ''' </summary>
   Public Sub Divide2(ByRef DataA As Data, ByRef DataB As Data)
-    Dim b As Arc
-    Dim pt1 As Pnt
     If Flag = 1011 Or Flag = -9988 Then
       DataA.Flg = Flag : DataA.SelFlg = 0 : DataA.Cpt = Cpnt
       DataA.R = Rad : DataA.Hko = Hoko
@@ -264,8 +262,7 @@ Public Class Data
         ' Both halves share the cut point, so they meet exactly.
         DataB.Spt = DataA.Ept
       Else
-        b = Me.ToArc() : pt1 = b.MidPt()
-        DataA.Ept = pt1 : DataB.Spt = DataA.Ept
+        DataA.Ept = Me.ToArc().MidPt() : DataB.Spt = DataA.Ept
       End If
     End If
   End Sub

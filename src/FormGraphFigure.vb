@@ -3,7 +3,6 @@ Public Class FormGraphFigure
     Dim icl, ictr, ixyz As Boolean
     Dim ia(6) As Integer, angL(6) As Double, type As Integer
     Dim nxtPen As New System.Drawing.Pen(Color.Silver, 1)
-    Dim myBrush As New SolidBrush (Color.Red)
     Dim Pwidth, Pheight As Integer
     Dim isDrag As Boolean = False
     Dim theRectangle As New Rectangle(New Point(0, 0), New Size(0, 0))
@@ -285,8 +284,7 @@ Public Class FormGraphFigure
         If e.Button = Windows.Forms.MouseButtons.Left Then
             isDrag = True
         End If
-        Dim myPicture As Control = CType(sender, Control)
-        startPoint = myPicture.PointToScreen(New Point(e.X, e.Y))
+        startPoint = CType(sender, Control).PointToScreen(New Point(e.X, e.Y))
         ' The end of an earlier short drag must not pair with this press.
         endPoint = New Point(0, 0)
 

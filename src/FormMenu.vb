@@ -57,7 +57,7 @@ Public Class FormMenu
          File.WriteLine(G01Hosei.ToString)
          File.WriteLine(DecRad.ToString)
          File.WriteLine(ColorPtn.ToString)
-         File.WriteLine(ExcelSw, ToString)    '1
+         File.WriteLine(ExcelSw.ToString)    '1
          ' Example: for DataFile "C:\a\b.nc", InStrRev gives 5 (1-based), Substring(5) gives
          ' "b.nc" and Substring(0, 4) gives "C:\a".
          Dim i As Integer = Math.Max(InStrRev(DataFile, "\"), InStrRev(DataFile, "/")) '最後の\か/までの文字数

@@ -22,7 +22,7 @@ Partial Public Class FormProfile
     Private Sub FormProfile_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim sw As System.IO.StreamWriter
         Try
-            Dim I, J As Integer
+            Dim I As Integer
             'outout to Profile.ini
             sw = New System.IO.StreamWriter(Curdr & "\Profile.ini")
             sw.WriteLine(txtZrapid.Text)  '1 rad value
@@ -76,8 +76,7 @@ Partial Public Class FormProfile
             sw.Close()
             sw = New System.IO.StreamWriter(Curdr & "\NcColor.ini")
             For I = 0 To NcColorNo - 1
-                J = NcColor(I).ToArgb
-                sw.WriteLine(J.ToString)
+                sw.WriteLine(NcColor(I).ToArgb.ToString)
             Next
             sw.Close()
 

@@ -7,7 +7,6 @@ Partial Public Class FormProfile
     ''' A blank name or a missing file shows a message and nothing is launched.
     ''' </summary>
     Private Sub btnEditR_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditR.Click
-        Dim FileName As String
         Dim i2 As Integer
         Dim a As String
         Dim FileNameFull As String
@@ -34,9 +33,7 @@ Partial Public Class FormProfile
         End If
         ' The path is wrapped in double quotes so a folder or file name with spaces reaches the
         ' editor as one argument.
-        FileName = UseEditor & " " & Chr(34) & FileNameFull & Chr(34) & " "
-
-        Call Shell(FileName, vbNormalFocus)
+        Call Shell(UseEditor & " " & Chr(34) & FileNameFull & Chr(34) & " ", vbNormalFocus)
         Exit Sub
     End Sub
 

@@ -270,7 +270,6 @@ Partial Public Class FormProfile
         ' Starts at 0 on every click, with the same meaning as in analysis2.
         Dim Otosu As Integer
         Dim Err As Boolean = False
-        Dim s As String
 
         Num2 = DataGridView1.RowCount
         For i As Integer = 0 To Num2 - 1
@@ -351,8 +350,7 @@ Partial Public Class FormProfile
                             DebugZ.WriteLine(" ------------------------------------------------------------------------ ")
                             DebugZ.WriteLine("干渉数 KanNO2 = " & KanNo2.ToString)
                             For j As Integer = 1 To KanNo2
-                                s = NCKan(j).ToNCstr()
-                                DebugZ.WriteLine(s)
+                                DebugZ.WriteLine(NCKan(j).ToNCstr())
                             Next
                             DebugZ.WriteLine(" ------------------------------------------------------------------------ ")
                             For j As Integer = 1 To NCLineNo
@@ -374,8 +372,7 @@ Partial Public Class FormProfile
                     DebugZ.WriteLine("干渉数 KanNO2 = " & KanNo2.ToString)
                     ' KanNo2 still holds the count from the row that built NCKan2.
                     For j As Integer = 1 To KanNo2
-                        s = NCKan2(j).ToNCstr()
-                        DebugZ.WriteLine(s)
+                        DebugZ.WriteLine(NCKan2(j).ToNCstr())
                     Next
                     DebugZ.WriteLine(" ------------------------------------------------------------------------ ")
 

@@ -13,7 +13,6 @@ Public Class FormProfileF
     Dim txtTYPE As String     ' Textboxの値
     Dim txtAng2 As String     ' Textboxの値
     Private FilePath As String
-    Private FilePath3 As String
     Private OrgColorF As System.Drawing.Color
     Private OrgColorB As System.Drawing.Color
     ''' <summary>
@@ -21,7 +20,6 @@ Public Class FormProfileF
     ''' point count. Either box being empty fails before any parsing.
     ''' </summary>
     Private Function analysis(ByVal ist As Integer) As Boolean
-        Dim File As String
         'ディレクトリとファイルの入力があるかどうかのチェック
         If txtDir.Text = "" Or txtFile.Text = "" Then
             If English = True Then
@@ -31,8 +29,7 @@ Public Class FormProfileF
             End If
             Return False
         End If
-        File = txtFile.Text
-        FilePath = txtDir.Text + "\" + File
+        FilePath = txtDir.Text + "\" + txtFile.Text
         If analysis2(ist) = False Then GoTo sk1
         Return True
 sk1:
@@ -310,7 +307,6 @@ sk10:
         Dim Ln1 As Line = New Line
         Dim Ln2 As Line
         Dim CA As Arc = New Arc
-        Dim CA2 As Arc = New Arc
         Dim EPnt As Pnt
         Dim Ln3 As Line = New Line
         Dim C3 As Pnt = New Pnt
@@ -594,7 +590,6 @@ sk10:
     ' データの入ったテキストファイルを読み込み、表示する
     Private Sub btnRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRead.Click
         Try
-            Dim FilePath As String
             Dim ss As String
             Dim kk As Integer
 
@@ -602,8 +597,7 @@ sk10:
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
                 Exit Sub
             End If
-            FilePath = OpenFileDialog1.FileName
-            DispModule.Ssr = New System.IO.StreamReader(FilePath)
+            DispModule.Ssr = New System.IO.StreamReader(OpenFileDialog1.FileName)
             kk = 0
             DataGridView1.Rows.Clear()
             While (True)
@@ -712,13 +706,11 @@ sk10:
     End Sub
     Private Sub btnWrite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWrite.Click
         Try
-            Dim FilePath As String
             Dim k As Integer
 
             SaveFileDialog1.FileName = "ZUKEI_TEIGI" '初期表示のファイル名
             If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
-            FilePath = SaveFileDialog1.FileName
-            Dim file As New System.IO.StreamWriter(FilePath)
+            Dim file As New System.IO.StreamWriter(SaveFileDialog1.FileName)
             Num2 = DataGridView1.RowCount
             For k = 0 To Num2 - 1
                 txtNo = CType(DataGridView1(0, k).Value, String)

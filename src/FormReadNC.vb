@@ -273,7 +273,7 @@ Public Class FormReadNC
             If ncLen = 0 Then Continue Do
 
             i = 0
-            Dim ms As Char = CStr(work.Substring(i, 1))
+            Dim ms As Char = work.Substring(i, 1)
             Select Case ms
                 ' Blocks starting with % or ( are not parsed.
                 Case "%", "("
@@ -589,7 +589,6 @@ Public Class FormReadNC
     Private Sub btnPlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlot.Click
         ' The local tanni hides the field and is taken from the buttons as they are now.
         Dim tanni As Double
-        Dim ch As Integer, nf As String = ""
         If rbn1.Checked Then
             tanni = 1
         ElseIf rbn1000.Checked Then
@@ -615,14 +614,11 @@ Public Class FormReadNC
             End If
             Exit Sub
         End If
-        nf = txtNCdata.Text
-        ch = 1
-
         ' File30 in Curdr is filled by ncplotX and terminated with "-9999" before the display form
         ' opens. It is closed on both paths.
         Ssw = New System.IO.StreamWriter(Curdr & "\File30")
 
-        If ncplotX(ch, tanni, nf) = 1 Then
+        If ncplotX(1, tanni, txtNCdata.Text) = 1 Then
             If English Then
                 MessageBox.Show("There is an Error. and Can't Display.", "Confirmation")
             Else

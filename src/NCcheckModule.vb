@@ -76,8 +76,7 @@ Module NCcheckModule
             ncLen = Len(sLine)
             If ncLen = 0 Then GoTo ends
             Debugwr.WriteLine(sLine)
-            Dim idd As Integer = 0
-            Dim c As Char = sLine.Substring(idd, 1)
+            Dim c As Char = sLine.Substring(0, 1)
             Select Case c
                 ' Program start, comment and program-number lines carry no moves.
                 Case "%", "(", "O"
