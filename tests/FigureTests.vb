@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>Figure data (FormProfileF) and the drawing rules of DispModule (issue 4).</summary>
+''' <summary>Figure data (FormProfileF) and the drawing rules of DispModule.</summary>
 Public Class FigureTests
   ''' <summary>Opens FormProfileF as FormMenu does, then points Curdr at a new temp folder and fills the grid.</summary>
   Private Shared Function Open(ParamArray rows()() As String) As FormProfileF

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>The basis data editor FormGraphData (issue 9).</summary>
+''' <summary>The basis data editor FormGraphData.</summary>
 Public Class GraphDataTests
   ''' <summary>Two groups: a line, an arc and a line; then one line.</summary>
   Private Shared ReadOnly Basis() As String = {"1011", "0 0 100 0", "-9988", "100 20 20 3 100 0 120 20", "1011", "120 20 120 60",

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The NC display, time and message windows of FormProfile (issue 7) and FormNCdisp (issue 8).
+''' The NC display, time and message windows of FormProfile and FormNCdisp.
 ''' </summary>
 Public Class NcDisplayTests
   'An NC file from blocks separated by "|"

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The NC data making core (issue 6): basis file → ReadData → NcDataLine → NcOffset → mf002x.
+''' The NC data making core: basis file → ReadData → NcDataLine → NcOffset → mf002x.
 ''' Contours run counter-clockwise; side 2 (G42) is outside them.
 ''' </summary>
 Public Class ProfileCoreTests

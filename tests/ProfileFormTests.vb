@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Making NC data (FormProfile, issue 7): each button as a user clicks it. The form keeps its own Curdr
+''' Making NC data (FormProfile): each button as a user clicks it. The form keeps its own Curdr
 ''' (Application.StartupPath); the tests point it and CommonModule.Curdr at a temp folder.
 ''' </summary>
 Public Class ProfileFormTests
